@@ -20,7 +20,10 @@ Public Class EmailLink
     End Sub
 
     Private Sub cmdSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSend.Click
-
+        ' The system's mail program takes the message as a mailto: link.
+        Dim mailto As String = "mailto:" & txtTo.Text & "?subject=" & Uri.EscapeDataString(txtSubject.Text) & "&body=" & Uri.EscapeDataString(msg)
+        If chkSendToSelf.Checked Then mailto &= "&cc=" & txtFrom.Text
+        Process.Start(mailto)
     End Sub
 End Class
 End Namespace

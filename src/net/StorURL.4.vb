@@ -347,7 +347,7 @@ Partial Public Class StorURL
         Dim btyeSourceText As Byte() = encode.GetBytes(str)
         Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider()
         Dim byteTarget As Byte() = md5.ComputeHash(btyeSourceText)
-        Dim base64 As String = Convert.ToBase64String(byteTarget)
+        Dim base64 As String = System.Convert.ToBase64String(byteTarget)
         Return base64
     End Function
 

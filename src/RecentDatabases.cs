@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+
+namespace StorURL
+{
+    /// <summary>
+    /// The recently opened database files, newest first, kept in recent.xml by XmlSerializer.
+    /// </summary>
+    [Serializable]
+    public class RecentDatabases
+    {
+        public List<string> RecentList;
+
+        public RecentDatabases()
+        {
+            RecentList = new List<string>();
+        }
+
+        public void AddFile(string filename)
+        {
+            RecentList.Remove(filename);
+            RecentList.Insert(0, filename);
+            if (RecentList.Count > Constants.CRAZY_MAX)
+            {
+                RecentList.RemoveRange(Constants.CRAZY_MAX, RecentList.Count - Constants.CRAZY_MAX);
+            }
+        }
+
+        public void Clear()
+        {
+            RecentList.Clear();
+        }
+    }
+}
