@@ -65,10 +65,10 @@ namespace StorURL
         /// <summary>
         /// The fields cover the form, so they take the drops that the caller allows on it.
         /// </summary>
-        protected override void OnAllowDropChanged(EventArgs e)
+        public override bool AllowDrop
         {
-            base.OnAllowDropChanged(e);
-            tlpFields.AllowDrop = AllowDrop;
+            get { return base.AllowDrop; }
+            set { base.AllowDrop = tlpFields.AllowDrop = value; }
         }
 
         private void AddRow(string text, Control control)

@@ -276,6 +276,7 @@ namespace StorURL
             bCancelScan.Visible = false;
             pbScanStatus.Value = 0;
             lStatusText.Text = e.Cancelled ? "Scan cancelled." : "Scan completed!";
+            DoWait();
             if (scanJob != ScanJob.Verify)
             {
                 SomethingChanged = true;

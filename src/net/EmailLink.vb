@@ -23,7 +23,11 @@ Public Class EmailLink
         ' The system's mail program takes the message as a mailto: link.
         Dim mailto As String = "mailto:" & txtTo.Text & "?subject=" & Uri.EscapeDataString(txtSubject.Text) & "&body=" & Uri.EscapeDataString(msg)
         If chkSendToSelf.Checked Then mailto &= "&cc=" & txtFrom.Text
-        Process.Start(mailto)
+        Try
+            Process.Start(mailto)
+        Catch ex As System.ComponentModel.Win32Exception
+            MessageBox.Show("The e-mail program could not be started (" & ex.Message & "). The message was:" & vbCrLf & vbCrLf & mailto, "Unable to send the link", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 End Class
 End Namespace

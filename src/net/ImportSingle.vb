@@ -41,7 +41,7 @@ Public Class ImportSingle
     Private Sub btnFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFile.Click
         Dim Dialog As New OpenFileDialog
         Dialog.Filter = "Internet Explorer URL Files (*.url)|*.url"
-        Dialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        Dialog.InitialDirectory = FavoritesFolder()
 
         ' On cancel the path stays as it was.
         If Dialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -51,7 +51,7 @@ Public Class ImportSingle
 
     Private Sub btnFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolder.Click
         Dim Dialog As New FolderBrowserDialog
-        Dialog.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        Dialog.SelectedPath = FavoritesFolder()
         Dialog.ShowNewFolderButton = False
         Dialog.Description = "Select a folder containing Internet Explorer favorites"
 

@@ -31,7 +31,7 @@ Public Class LogViewer
     End Sub
 
     Private Sub LogViewer_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim logPath As String = asp & "\profiles\" & UserName & "\scanlog.txt"
+        Dim logPath As String = asp & "\Profiles\" & UserName & "\scanlog.txt"
         If File.Exists(logPath) Then
             txtLog.Text = File.ReadAllText(logPath)
         Else

@@ -84,6 +84,16 @@ Public Module PublicStuff
     End Sub
 
     ''' <summary>
+    ''' The user's Favorites folder; where the system names none (as under Mono), the Favorites
+    ''' folder of the user's home.
+    ''' </summary>
+    Public Function FavoritesFolder() As String
+        Dim fav As String = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        If fav = "" Then fav = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Favorites")
+        Return fav
+    End Function
+
+    ''' <summary>
     ''' The name with each character a file name may not hold replaced by "_".
     ''' </summary>
     Public Function SafeFileName(ByVal name As String) As String

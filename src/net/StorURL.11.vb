@@ -33,7 +33,7 @@ Partial Public Class StorURL
         Dim suo As New SUOnline
         If suo.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-        Dim root As String = asp & "\profiles\" & UserName
+        Dim root As String = asp & "\Profiles\" & UserName
         Dim rows As New System.Text.StringBuilder
         Dim count As Integer = 0
         For Each folder As String In IO.Directory.GetDirectories(root, "*", IO.SearchOption.AllDirectories)
@@ -70,7 +70,7 @@ Partial Public Class StorURL
         If sfd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Dim zip As New ICSharpCode.SharpZipLib.Zip.FastZip
             zip.CreateEmptyDirectories = True
-            zip.CreateZip(sfd.FileName, asp & "\profiles\" & UserName, True, Nothing)
+            zip.CreateZip(sfd.FileName, asp & "\Profiles\" & UserName, True, Nothing)
         End If
         sfd.Dispose()
     End Sub
@@ -79,7 +79,7 @@ Partial Public Class StorURL
         Dim ofd As New OpenFileDialog
         ofd.Filter = "StorURL Backup (*.zip)|*.zip"
         If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            Dim path As String = asp & "\profiles\" & UserName
+            Dim path As String = asp & "\Profiles\" & UserName
             For Each folder As String In IO.Directory.GetDirectories(path)
                 IO.Directory.Delete(folder, True)
             Next
@@ -102,7 +102,7 @@ Partial Public Class StorURL
     End Sub
 
     Private Sub mnuGenHTMLAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGenHTMLAll.Click
-        GenerateHTML(IO.Directory.GetDirectories(asp & "\profiles\" & UserName), UserName, True)
+        GenerateHTML(IO.Directory.GetDirectories(asp & "\Profiles\" & UserName), UserName, True)
     End Sub
 
     ''' <summary>

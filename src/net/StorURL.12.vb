@@ -24,6 +24,10 @@ Partial Public Class StorURL
         End If
     End Sub
 
+    Private Sub tvwMain_AfterSelectScanAll(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles tvwMain.AfterSelect
+        If Language <> "Spanish" Then mnuScanAll.Text = "All links in " & e.Node.Text
+    End Sub
+
     ''' <summary>
     ''' Puts CheckURL's answer in each item's Error Message column and returns how many were bad.
     ''' The toolbar's Abort button sets abortScan, which ends the loop before the next site.
@@ -72,7 +76,7 @@ Partial Public Class StorURL
     End Sub
 
     Private Sub mnuContents_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuContents.Click
-        Process.Start(IO.Path.Combine(Application.StartupPath, "Help", "index.html"))
+        InfoDisplayWindow(IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "Help", "index.html")), "StorURL Help", Me, New Size(CInt(Me.Width * 0.8), CInt(Me.Height * 0.8)))
     End Sub
 
     ''' <summary>
@@ -90,15 +94,21 @@ Partial Public Class StorURL
         Dim latest As String = System.Text.RegularExpressions.Regex.Match(resp, """latest_version""\s*:\s*""([^""]*)""").Groups(1).Value
         If latest = "" Then
             MessageBox.Show(System.Text.RegularExpressions.Regex.Match(resp, """message""\s*:\s*""([^""]*)""").Groups(1).Value, "Unable to check for updates", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-        ElseIf New Version(latest) > New Version(Application.ProductVersion) Then
+        ElseIf New Version(latest) > My.Application.Info.Version Then
             Dim ui As New UpdateInfo
             ui.TopMost = KeepOnTop
             ui.Label1.Text = ui.Label1.Text.Replace("%v", latest)
-            ui.txtInformation.Text = "Installed version: " & Application.ProductVersion & vbCrLf & "Available version: " & latest
-            If ui.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then Process.Start("http://www.software-vendor.example")
+            ui.txtInformation.Text = "Installed version: " & My.Application.Info.Version.ToString & vbCrLf & "Available version: " & latest
+            If ui.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                Try
+                    Process.Start("http://www.software-vendor.example")
+                Catch ex As System.ComponentModel.Win32Exception
+                    MessageBox.Show("The download page http://www.software-vendor.example could not be opened: " & ex.Message, "Unable to open the download page", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End Try
+            End If
             ui.Dispose()
         Else
-            MessageBox.Show("You are running the latest version of StorURL: " & Application.ProductVersion & ".", "Latest Version", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("You are running the latest version of StorURL: " & My.Application.Info.Version.ToString & ".", "Latest Version", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 

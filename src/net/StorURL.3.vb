@@ -463,7 +463,6 @@ Partial Public Class StorURL
         Me.mnuEmail.Enabled = False
         Me.mnuEmail.Index = 6
         Me.mnuEmail.Text = "E-Mail Link"
-        Me.mnuEmail.Visible = False
         '
         'mnuView
         '

@@ -26,7 +26,7 @@ Partial Public Class StorURL
 
         If LogScans Then
             Try
-                LogFile = New StreamWriter(asp & "\profiles\" & UserName & "\scanlog.txt", True)
+                LogFile = New StreamWriter(asp & "\Profiles\" & UserName & "\scanlog.txt", True)
             Catch MyEx As Exception
                 MessageBox.Show("The following error occured. Logging will not take place for " & _
                                 "this scan." & Environment.NewLine & Environment.NewLine & MyEx.Message, _
@@ -40,6 +40,7 @@ Partial Public Class StorURL
 
             If Not IsValidUrl(url) Then
                 CheckURL = "Invalid URL"
+                If LogFile IsNot Nothing Then LogFile.WriteLine(Now.ToString & vbTab & "Invalid URL" & vbTab & sitetitle & vbTab & url) : LogFile.Close()
                 Exit Function
             End If
 
@@ -84,6 +85,7 @@ Partial Public Class StorURL
                     Exit Function
                 End If
 
+                If LogFile IsNot Nothing Then LogFile.WriteLine(Now.ToString & vbTab & myHttpWebResponse.StatusCode.ToString & vbTab & sitetitle & vbTab & url)
                 Select Case myHttpWebResponse.StatusCode.ToString
                     Case "NoContent" ' 204 No Content 
                         CheckURL = "204 No Content"

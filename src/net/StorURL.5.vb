@@ -310,7 +310,7 @@ Partial Public Class StorURL
     ''' write to the same file, and the later one wins.
     ''' </summary>
     Private Sub ImportSU1DB(ByVal fName As String)
-        Dim path As String = asp & "\profiles\" & UserName & "\StorURL Imports"
+        Dim path As String = asp & "\Profiles\" & UserName & "\StorURL Imports"
         If Not Directory.Exists(path) Then Directory.CreateDirectory(path)
         Dim reader As New StreamReader(fName)
         While reader.Peek <> -1
@@ -355,7 +355,7 @@ Partial Public Class StorURL
     ''' </summary>
     Private Sub ImportSU2DB(ByVal fName As String)
         Dim reader As New StreamReader(fName)
-        Dim path As String = asp & "\profiles\" & UserName & "\StorURL Imports"
+        Dim path As String = asp & "\Profiles\" & UserName & "\StorURL Imports"
         While reader.Peek <> -1
             Dim line As String = reader.ReadLine
             If Not line.StartsWith("#") And line.Length > 0 Then
@@ -382,18 +382,17 @@ Partial Public Class StorURL
             Dim line As String = reader.ReadLine
             If Not line.StartsWith("#") And line.Length > 0 Then
                 If line.StartsWith("=") Then
-                    ' Fields are name|url|desc|?|category, and parts(3) is not used. The file is
-                    ' written in the order url, name, desc, unlike ImportSU1DB.
+                    ' Fields are name|url|desc|?|category, and parts(3) is not used.
                     Dim parts() As String = line.Substring(1).Split("|".ToCharArray)
                     Dim name As String = parts(0)
                     Dim url As String = parts(1)
                     Dim desc As String = parts(2)
                     Dim category As String = parts(4)
-                    Dim target As String = ResolveImportPath(path, category & "\" & url.Replace(".", "_"))
+                    Dim target As String = ResolveImportPath(path, category & "\" & SanitizeTitle(url))
                     If target IsNot Nothing Then
                         Dim writer As New StreamWriter(target)
-                        writer.WriteLine(":" & url)
                         writer.WriteLine(":" & name)
+                        writer.WriteLine(":" & url)
                         writer.WriteLine(":" & desc)
                         writer.Close()
                         writer = Nothing
@@ -408,11 +407,11 @@ Partial Public Class StorURL
     End Sub
     ''' <summary>
     ''' Returns the full path only when it stays inside basePath, otherwise Nothing. The root gets a
-    ''' trailing "\" so that a sibling such as "StorURL Imports2" does not pass the prefix test. A
+    ''' trailing separator so that a sibling such as "StorURL Imports2" does not pass the prefix test. A
     ''' relative path like "..\x" resolves outside the root and is rejected.
     ''' </summary>
     Private Function ResolveImportPath(ByVal basePath As String, ByVal relative As String) As String
-        Dim root As String = System.IO.Path.GetFullPath(basePath).TrimEnd("\"c) & "\"
+        Dim root As String = System.IO.Path.GetFullPath(basePath).TrimEnd(System.IO.Path.DirectorySeparatorChar) & System.IO.Path.DirectorySeparatorChar
         Dim full As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(root, relative))
         If full.StartsWith(root, StringComparison.OrdinalIgnoreCase) Then Return full
         Return Nothing
@@ -484,6 +483,7 @@ Partial Public Class StorURL
             SaveSetting("StorURL", UserName & "\General", "Width", Me.Width.ToString)
             SaveSetting("StorURL", UserName & "\General", "Height", Me.Height.ToString)
         End If
+        WriteOptions(UserName)
     End Sub
 
     Private Sub mnuUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUpdates.Click

@@ -14,7 +14,7 @@ Partial Public Class StorURL
 #Region "Backgroundworkers, main loops and functions"
     Private Sub DoImportIE(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Dim userpath As String = e.Argument.ToString() & "\"
-        Dim deststring As String = asp & "\profiles\" & UserName & "\IE Favorites\"
+        Dim deststring As String = asp & "\Profiles\" & UserName & "\IE Favorites\"
         Dim curfile As String
         If Not Directory.Exists(deststring) Then
             Directory.CreateDirectory(deststring)
@@ -28,7 +28,7 @@ Partial Public Class StorURL
             importbgw.ReportProgress(0, curfile)
             If curfile.EndsWith(".url") Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
-                tempstring = Mid(tempstring, tempstring.LastIndexOf("\") + 2)
+                tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
                 cursor = tempstring
                 tempstring = tempstring.Replace(".", "_")
                 Dim srFav As New StreamWriter(deststring & "\" & tempstring)
@@ -60,7 +60,7 @@ Partial Public Class StorURL
     Private Sub ImportWorkerReportProgress(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
         If wait IsNot Nothing Then
             tmpstring = e.UserState.ToString
-            wait.Label2.Text = tmpstring.Substring(tmpstring.LastIndexOf("\") + 1)
+            wait.Label2.Text = tmpstring.Substring(tmpstring.LastIndexOfAny("\/".ToCharArray) + 1)
             wait.Invalidate()
         End If
     End Sub
@@ -78,18 +78,18 @@ Partial Public Class StorURL
             AddHandler importbgw.RunWorkerCompleted, AddressOf ImportWorkerDone
             AddHandler importbgw.ProgressChanged, AddressOf ImportWorkerReportProgress
             If frmImport.optIE.Checked Then
-                Dim deststring As String = asp & "\profiles\" & UserName & "\IE Favorites\"
+                Dim deststring As String = asp & "\Profiles\" & UserName & "\IE Favorites\"
                 If Not Directory.Exists(deststring) Then
                     Directory.CreateDirectory(deststring)
                     tvwMain.Nodes.Add("IE Favorites").Tag = deststring
                 End If
-                Dim userpath As String = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+                Dim userpath As String = FavoritesFolder()
                 AddHandler importbgw.DoWork, AddressOf DoImportIE
                 importbgw.RunWorkerAsync(userpath)
             End If
 
             If frmImport.optFirefox.Checked Then
-                Dim deststring As String = asp & "\profiles\" & UserName & "\Firefox Imports\"
+                Dim deststring As String = asp & "\Profiles\" & UserName & "\Firefox Imports\"
                 If Not Directory.Exists(deststring) Then
                     Directory.CreateDirectory(deststring)
                     Dim newtn As New TreeNode
@@ -103,7 +103,7 @@ Partial Public Class StorURL
             End If
 
             If frmImport.optOpera.Checked Then
-                Dim deststring As String = asp & "\profiles\" & UserName & "\Opera Imports\"
+                Dim deststring As String = asp & "\Profiles\" & UserName & "\Opera Imports\"
                 If Not Directory.Exists(deststring) Then
                     Directory.CreateDirectory(deststring)
                     tvwMain.Nodes.Add("Opera Imports").Tag = deststring
@@ -150,7 +150,7 @@ Partial Public Class StorURL
             Dim catNode As New TreeNode
             catNode.Text = "nothing"
 
-            Dim path As String = asp & "\profiles\" & UserName & "\SUOnline"
+            Dim path As String = asp & "\Profiles\" & UserName & "\SUOnline"
             If Not Directory.Exists(path) Then
                 Directory.CreateDirectory(path)
                 catNode.Text = "SUOnline"
@@ -181,7 +181,7 @@ Partial Public Class StorURL
     Private Sub ImportIEFavorites(ByVal userpath As String)
         userpath = userpath & "\"
 
-        Dim deststring As String = asp & "\profiles\" & UserName & "\IE Favorites\"
+        Dim deststring As String = asp & "\Profiles\" & UserName & "\IE Favorites\"
         Dim curfile As String
         If Not Directory.Exists(deststring) Then
             Directory.CreateDirectory(deststring)
@@ -194,7 +194,7 @@ Partial Public Class StorURL
 
             If curfile.EndsWith(".url") Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
-                tempstring = Mid(tempstring, tempstring.LastIndexOf("\") + 2)
+                tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
                 cursor = tempstring
                 tempstring = tempstring.Replace(".", "_")
                 Dim srFav As New StreamWriter(deststring & "\" & tempstring)
@@ -234,7 +234,7 @@ Partial Public Class StorURL
             Dim lbProfiles As New ListBox
             lbProfiles.Dock = DockStyle.Top
             For Each profile As String In Directory.GetDirectories(userpath)
-                lbProfiles.Items.Add(profile.Substring(profile.LastIndexOf("\") + 1))
+                lbProfiles.Items.Add(profile.Substring(profile.LastIndexOfAny("\/".ToCharArray) + 1))
             Next
             pform.Controls.Add(lbProfiles)
 
@@ -251,7 +251,7 @@ Partial Public Class StorURL
             userpath = userpath & "\bookmarks.html"
         End If
 
-        Dim deststring As String = asp & "\profiles\" & UserName & "\Firefox Imports\"
+        Dim deststring As String = asp & "\Profiles\" & UserName & "\Firefox Imports\"
         If Not Directory.Exists(deststring) Then
             Directory.CreateDirectory(deststring)
             Dim newtn As New TreeNode
@@ -340,7 +340,7 @@ Partial Public Class StorURL
             MessageBox.Show("Still can't import the Opera Hotlist file. Giving up.", "Operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
 
-            Dim deststring As String = asp & "\profiles\" & UserName & "\Opera Imports\"
+            Dim deststring As String = asp & "\Profiles\" & UserName & "\Opera Imports\"
             If Not Directory.Exists(deststring) Then
                 Directory.CreateDirectory(deststring)
                 tvwMain.Nodes.Add("Opera Imports").Tag = deststring
@@ -393,7 +393,7 @@ Partial Public Class StorURL
         ofd.Multiselect = False
         Dim dr As DialogResult = ofd.ShowDialog(Me)
         If dr = Windows.Forms.DialogResult.OK Then
-            If ofd.FileName.Substring(ofd.FileName.LastIndexOf("\") + 1) = "sitedb.udb" Then
+            If IO.Path.GetFileName(ofd.FileName) = "sitedb.udb" Then
                 ImportSU2DB(ofd.FileName)
             Else
                 ImportSU1DB(ofd.FileName)
@@ -627,7 +627,7 @@ Partial Public Class StorURL
     Private Sub mnuExportDB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExportDB.Click
         If MessageBox.Show("StorURL does not remove items from your current Internet Explorer favorites, it only adds new ones and updates existing ones. If you have moved favorites around in StorURL and you are re-exporting to Internet Explorer, you might want to delete your current IE favorites, or move them to a different location." & Environment.NewLine & Environment.NewLine & "Would you like to open the Favorites folder now so you can manually move or delete them?", "User action required", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             Dim psi As New ProcessStartInfo
-            psi.Arguments = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+            psi.Arguments = FavoritesFolder()
             psi.FileName = "explorer.exe"
             Process.Start(psi)
             If MessageBox.Show("Click OK when you are ready to initialize the export. Click cancel if you changed your mind.", "User action required", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) = Windows.Forms.DialogResult.Cancel Then Exit Sub
@@ -647,7 +647,7 @@ Partial Public Class StorURL
     End Sub
 
     Private Sub DoIEExport(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        ExportFolderToIE(asp & "\profiles\" & UserName, asp & "\profiles\" & UserName)
+        ExportFolderToIE(asp & "\Profiles\" & UserName, asp & "\Profiles\" & UserName)
     End Sub
 
 #End Region

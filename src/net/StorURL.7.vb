@@ -19,7 +19,7 @@ Partial Public Class StorURL
     ''' startFolder are not exported.
     ''' </summary>
     Private Sub ExportFolderToIE(ByVal parentFolder As String, ByVal startFolder As String)
-        Dim FavFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        Dim FavFolder As String = FavoritesFolder()
         For Each subfolder As String In Directory.GetDirectories(parentFolder)
             Dim IEFolder As String = subfolder.Replace(startFolder, "")
             If Not Directory.Exists(FavFolder & IEFolder) Then Directory.CreateDirectory(FavFolder & IEFolder)
@@ -33,7 +33,7 @@ Partial Public Class StorURL
         Dim counter As Integer = 0
         For Each thesite As String In Directory.GetFiles(parentFolder)
             ' Progress is always 0 percent; only the file name is reported.
-            exportbgw.ReportProgress(0, thesite.Substring(thesite.LastIndexOf("\") + 1))
+            exportbgw.ReportProgress(0, thesite.Substring(thesite.LastIndexOfAny("\/".ToCharArray) + 1))
             Dim sr As New StreamReader(thesite)
             Dim str1 As String
             While sr.Peek <> -1
@@ -62,7 +62,7 @@ Partial Public Class StorURL
             sr.Close()
             sr.Dispose()
             ' For example, site "News" in startFolder\Work becomes Favorites\Work\News.url.
-            Dim fullfilename As String = FavFolder & parentFolder.Replace(startFolder, "") & thesite.Substring(thesite.LastIndexOf("\")) & ".url"
+            Dim fullfilename As String = FavFolder & parentFolder.Replace(startFolder, "") & thesite.Substring(thesite.LastIndexOfAny("\/".ToCharArray)) & ".url"
             PublicStuff.WriteINI("InternetShortcut", "URL", res, fullfilename)
             PublicStuff.WriteINI("InternetShortcut", "Description", res2, fullfilename)
             ' The field counter restarts for each site file.
@@ -99,7 +99,7 @@ Partial Public Class StorURL
         Dim singleimport As New ImportSingle
         If singleimport.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             If singleimport.Path.EndsWith(".url") Then
-                Dim currentitem As String = singleimport.Path.Substring(singleimport.Path.LastIndexOf("\") + 1)
+                Dim currentitem As String = singleimport.Path.Substring(singleimport.Path.LastIndexOfAny("\/".ToCharArray) + 1)
                 ' Strips the extension: "C:\Fav\News.url" gives the name "News".
                 currentitem = currentitem.Substring(0, currentitem.LastIndexOf("."))
                 Dim uri As String = PublicStuff.ReadINI("InternetShortcut", "URL", singleimport.Path)
@@ -112,6 +112,7 @@ Partial Public Class StorURL
                 ' directly in the folder are read.
                 If singleimport.Recursive Then
                     ImportIEFavorites(singleimport.Path)
+                    LoadDatabase(UserName)
                 Else
                     ImportSingleFolder(singleimport.Path)
                 End If
@@ -126,7 +127,7 @@ Partial Public Class StorURL
         Dim struri As String = ""
         Dim strdescription As String = ""
         For Each f As String In Directory.GetFiles(path, "*.url")
-            currentitem = f.Substring(f.LastIndexOf("\") + 1)
+            currentitem = f.Substring(f.LastIndexOfAny("\/".ToCharArray) + 1)
             currentitem = currentitem.Substring(0, currentitem.LastIndexOf("."))
             struri = PublicStuff.ReadINI("InternetShortcut", "URL", f)
             strdescription = PublicStuff.ReadINI("InternetShortcut", "Description", f)
@@ -191,7 +192,7 @@ Partial Public Class StorURL
                 Dim lvi As ListViewItem = lstMain.SelectedItems(0)
                 Dim newcat As String = Me.defaultnode.Tag.ToString
                 Dim afn As String = lvi.Tag.ToString
-                afn = afn.Substring(afn.LastIndexOf("\") + 1)
+                afn = afn.Substring(afn.LastIndexOfAny("\/".ToCharArray) + 1)
                 ' File.Move throws if a file with that name already exists in the default
                 ' category.
                 File.Move(lvi.Tag.ToString, newcat & "\" & afn)

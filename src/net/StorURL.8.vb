@@ -31,7 +31,7 @@ Partial Public Class StorURL
     Private controlKeyDown, shiftKeyDown As Boolean
     Friend abortScan As Boolean
     Friend floatingtoolbar As New BookmarkBar
-    Friend favmenu As New ContextMenuStrip
+    Friend WithEvents favmenu As New ContextMenuStrip
 #End Region
 
 #Region "Start"
@@ -45,17 +45,17 @@ Partial Public Class StorURL
         UserName = Environment.UserName
         Directory.CreateDirectory(asp & "\Profiles\" & UserName)
         ReadOptions(UserName)
-
-        If PasswordProtect AndAlso Encrypt(InputBox("This copy of StorURL is password protected. Enter the password:", "StorURL")) <> Password Then
-            MessageBox.Show("The password is not correct.", "StorURL", MessageBoxButtons.OK, MessageBoxIcon.Stop)
-            Me.Close()
-            Return
-        End If
-
         Me.Left = CInt(GetSetting("StorURL", UserName & "\General", "Left", Me.Left.ToString))
         Me.Top = CInt(GetSetting("StorURL", UserName & "\General", "Top", Me.Top.ToString))
         Me.Width = CInt(GetSetting("StorURL", UserName & "\General", "Width", Me.Width.ToString))
         Me.Height = CInt(GetSetting("StorURL", UserName & "\General", "Height", Me.Height.ToString))
+
+        If PasswordProtect AndAlso Encrypt(InputBox("This copy of StorURL is password protected. Enter the password:", "StorURL")) <> Password Then
+            MessageBox.Show("The password is not correct.", "StorURL", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            ' Closed once the start is over: closing a form inside its own Load is not safe.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
+            Return
+        End If
 
         LoadDatabase(UserName)
     End Sub

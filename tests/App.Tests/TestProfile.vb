@@ -51,14 +51,14 @@ Public Module TestProfile
     End Function
 
     ''' <summary>
-    ''' Runs act on the first visible open form of type T once it shows: the modal dialog that the
-    ''' code under test opens next.
+    ''' Runs act on the first modal form of type T once it shows: the dialog that the code under
+    ''' test opens next.
     ''' </summary>
     Public Sub OnDialog(Of T As Form)(ByVal act As Action(Of T))
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms
-                                     If TypeOf f Is T AndAlso f.Visible Then
+                                     If TypeOf f Is T AndAlso f.Visible AndAlso f.Modal AndAlso f.DialogResult = DialogResult.None Then
                                          tmr.Stop()
                                          tmr.Dispose()
                                          act(DirectCast(f, T))
