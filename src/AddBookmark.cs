@@ -14,6 +14,15 @@ namespace StorURL
             InitializeComponent();
         }
 
+        /// <summary>
+        /// A size that was never saved (0) gives the smallest size.
+        /// </summary>
+        protected override void OnLoad(EventArgs e)
+        {
+            Size = new Size(Math.Max(Width, MinimumSize.Width), Math.Max(Height, MinimumSize.Height));
+            base.OnLoad(e);
+        }
+
         public string BookmarkName { get { return tbName.Text; } set { tbName.Text = value; } }
         public string BookmarkURL { get { return tbURL.Text; } set { tbURL.Text = value; } }
         public string BookmarkDescription { get { return tbDescription.Text; } set { tbDescription.Text = value; } }
@@ -128,9 +137,9 @@ namespace StorURL
             this.bCancel.Location = new Point(342, 6);
             this.bCancel.Size = new Size(90, 30);
             this.bCancel.Text = "Cancel";
+            this.pButtons.Size = new Size(440, 42);
             this.pButtons.Controls.AddRange(new Control[] { this.pbIcon, this.bOK, this.bCancel });
             this.pButtons.Dock = DockStyle.Bottom;
-            this.pButtons.Size = new Size(440, 42);
 
             this.AcceptButton = this.bOK;
             this.CancelButton = this.bCancel;
@@ -139,7 +148,7 @@ namespace StorURL
             this.Controls.Add(this.pButtons);
             this.MinimizeBox = false;
             this.MaximizeBox = false;
-            this.MinimumSize = new Size(360, 300);
+            this.MinimumSize = new Size(420, 360);
             this.ShowInTaskbar = false;
             this.StartPosition = FormStartPosition.CenterParent;
             this.Text = "Bookmark Properties";

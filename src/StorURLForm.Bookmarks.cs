@@ -387,7 +387,6 @@ namespace StorURL
             {
                 item.Selected = true;
             }
-            lvMain.Focus();
         }
 
         /// <summary>
@@ -607,7 +606,6 @@ namespace StorURL
         /// </summary>
         private void Search(string query)
         {
-            searchQuery = query;
             string match = searchCase ? "instr({0}, @query) > 0" : "instr(lower({0}), lower(@query)) > 0";
             List<string> fields = new List<string>();
             if (searchTitle) { fields.Add(string.Format(match, "name")); }
@@ -630,7 +628,7 @@ namespace StorURL
 
         /// <summary>
         /// Replaces the search results with what the inserts find and shows them under the Search
-        /// Results node; finding nothing is reported.
+        /// Results node with the title; finding nothing is reported.
         /// </summary>
         private void FillSearchResults(List<string> inserts, string title, string nothing, params SQLiteParameter[] values)
         {
@@ -646,8 +644,8 @@ namespace StorURL
                 transaction.Commit();
             }
 
+            searchQuery = title;
             if (tvMain.SelectedNode == searchresults) { ReloadList(); } else { tvMain.SelectedNode = searchresults; }
-            lSearchQuery.Text = title;
 
             if (Convert.ToInt32(new SQLiteCommand("select count(*) from search_results", this.connection).ExecuteScalar()) == 0)
             {

@@ -401,6 +401,8 @@ namespace StorURL
                     command.Parameters.Add(new SQLiteParameter("@id", password.Key));
                     command.ExecuteNonQuery();
                 }
+                // The copies in the search results follow their bookmarks.
+                new SQLiteCommand("update search_results set password = (select password from urls where urls.id = search_results.id) where iscategory = 0", connection).ExecuteNonQuery();
                 SetDBOption("password", newPassword);
                 transaction.Commit();
             }

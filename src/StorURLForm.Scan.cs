@@ -200,7 +200,7 @@ namespace StorURL
             }
         }
 
-        public static string StatusText(object status)
+        private static string StatusText(object status)
         {
             int code;
             if (status == null || !int.TryParse(status.ToString(), out code)) { return string.Empty; }

@@ -26,7 +26,7 @@ Public Class EmailLink
         Try
             Process.Start(mailto)
         Catch ex As System.ComponentModel.Win32Exception
-            MessageBox.Show("The e-mail program could not be started (" & ex.Message & "). The message was:" & vbCrLf & vbCrLf & mailto, "Unable to send the link", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("The e-mail program could not be started (" & ex.Message & ") for this link:" & vbCrLf & vbCrLf & mailto, "Unable to send the link", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 End Class

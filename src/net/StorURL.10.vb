@@ -181,7 +181,8 @@ Partial Public Class StorURL
 
 #Region "Tray"
     Private Sub StorURL_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
-        If MinimizeToTray And Me.WindowState = FormWindowState.Minimized Then
+        ' Mono also resizes while the tray icon shows the window again, which must not hide it.
+        If MinimizeToTray And Me.WindowState = FormWindowState.Minimized And Not tray.Visible Then
             Me.Hide()
             tray.Visible = True
         End If

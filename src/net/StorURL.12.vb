@@ -38,13 +38,12 @@ Partial Public Class StorURL
         btnAbortScan.Visible = True
         statusProgBar.Maximum = items.Length
         For i As Integer = 0 To items.Length - 1
-            Application.DoEvents()
-            If abortScan Then Exit For
             Dim lvi As ListViewItem = items(i)
             statusMainLabel.Text = "Scanning " & lvi.Text & "..."
             statusProgBar.Value = i
             statusPercentage.Text = Math.Round(i / items.Length * 100).ToString & "%"
-            ss1.Refresh()
+            Application.DoEvents()
+            If abortScan Then Exit For
             While lvi.SubItems.Count < 3
                 lvi.SubItems.Add("")
             End While

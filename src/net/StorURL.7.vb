@@ -159,7 +159,8 @@ Partial Public Class StorURL
     End Sub
 
     Private Sub btnQSClear_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles btnQSClear.MouseLeave
-        btnQSClear.BorderStyle = BorderStyle.None
+        ' Mono sends a Leave when the border changes under the cursor; only a real leave clears it.
+        If Not btnQSClear.ClientRectangle.Contains(btnQSClear.PointToClient(Cursor.Position)) Then btnQSClear.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub cmdQSGo_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles cmdQSGo.MouseEnter
@@ -168,7 +169,7 @@ Partial Public Class StorURL
     End Sub
 
     Private Sub cmdQSGo_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles cmdQSGo.MouseLeave
-        cmdQSGo.BorderStyle = BorderStyle.None
+        If Not cmdQSGo.ClientRectangle.Contains(cmdQSGo.PointToClient(Cursor.Position)) Then cmdQSGo.BorderStyle = BorderStyle.None
     End Sub
 #End Region
 #End Region

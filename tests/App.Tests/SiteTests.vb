@@ -174,4 +174,23 @@ Public Class SiteTests
         Assert.Empty(f.lstMain.Items)
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub ExportSelectedWritesAUrlFile()
+        TestProfile.Reset()
+        TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/", "Manuals")
+        Dim target As String = Path.Combine(Path.GetTempPath(), "su-export.url")
+        File.Delete(target)
+        Dim f = Open("Work")
+        f.lstMain.Items(0).Selected = True
+        f.lstMain_Click(f.lstMain, EventArgs.Empty)
+        TestProfile.OnDialog(Of Form)(Sub(d)
+                                          d.Controls.OfType(Of ComboBox).Single(Function(c) c.Text = "Docs").Text = target
+                                          d.Controls.OfType(Of Button).Single(Function(b) b.Text = "Save").PerformClick()
+                                      End Sub)
+        Raise(f.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(f.btnExport))
+        Assert.Equal("http://docs.example/", PublicStuff.ReadINI("InternetShortcut", "URL", target))
+        Assert.Equal("Manuals", PublicStuff.ReadINI("InternetShortcut", "Description", target))
+        f.Close()
+    End Sub
 End Class

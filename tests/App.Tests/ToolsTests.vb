@@ -10,6 +10,7 @@ Public Class ToolsTests
         Public ReadOnly Listener As New Net.HttpListener
         Public ReadOnly Seen As New Concurrent.ConcurrentQueue(Of String)
         Public ReadOnly Url As String
+        Private ReadOnly Worker As Threading.Thread
 
         Public Sub New()
             Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -18,7 +19,7 @@ Public Class ToolsTests
             l.Stop()
             Listener.Prefixes.Add(Url)
             Listener.Start()
-            Dim t As New Threading.Thread(Sub()
+            Worker = New Threading.Thread(Sub()
                                               While Listener.IsListening
                                                   Try
                                                       Dim c = Listener.GetContext()
@@ -30,12 +31,12 @@ Public Class ToolsTests
                                                   End Try
                                               End While
                                           End Sub)
-            t.IsBackground = True
-            t.Start()
+            Worker.Start()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Listener.Close()
+            Worker.Join(5000)
         End Sub
     End Class
 
