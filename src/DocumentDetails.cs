@@ -22,7 +22,6 @@ namespace StorURL
             try
             {
                 TOWebClient client = new TOWebClient();
-                client.Timeout = 10000;
                 client.Encoding = Encoding.UTF8;
                 HtmlDocument document = new HtmlDocument();
                 document.LoadHtml(client.DownloadString(url));

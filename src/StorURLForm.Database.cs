@@ -249,6 +249,8 @@ namespace StorURL
             copyToolStripMenuItem1.Enabled = editPropertiesToolStripMenuItem1.Enabled = editPropertiesToolStripMenuItem.Enabled = selected;
             copyToolStripMenuItem.Enabled = deleteToolStripMenuItem.Enabled = scanSelectedSiteToolStripMenuItem.Enabled = autoFillSelectedSitesToolStripMenuItem.Enabled = selected;
             tbutEdit.Enabled = tbutCopy.Enabled = tbutDelete.Enabled = tbutVerify.Enabled = bEditSite.Visible = selected;
+            // Mono does not move a hidden control anchored to the right when its panel is resized.
+            bEditSite.Left = pSiteInformation.ClientSize.Width - bEditSite.Width;
 
             if (dontrenderinfopanel) { return; }
 

@@ -7,35 +7,39 @@ Public Class ToolsTests
     ''' </summary>
     Private Class Sites
         Implements IDisposable
-        Public ReadOnly Listener As New Net.HttpListener
+        Private ReadOnly Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Private ReadOnly Worker As Threading.Thread
         Public ReadOnly Seen As New Concurrent.ConcurrentQueue(Of String)
         Public ReadOnly Url As String
-        Private ReadOnly Worker As Threading.Thread
 
         Public Sub New()
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Url = "http://127.0.0.1:" & CType(l.LocalEndpoint, Net.IPEndPoint).Port & "/"
-            l.Stop()
-            Listener.Prefixes.Add(Url)
             Listener.Start()
+            Url = "http://127.0.0.1:" & CType(Listener.LocalEndpoint, Net.IPEndPoint).Port & "/"
             Worker = New Threading.Thread(Sub()
-                                              While Listener.IsListening
-                                                  Try
-                                                      Dim c = Listener.GetContext()
-                                                      Seen.Enqueue(c.Request.Url.AbsolutePath & " " & c.Request.UserAgent)
-                                                      If c.Request.Url.AbsolutePath = "/slow" Then Threading.Thread.Sleep(1500)
-                                                      c.Response.StatusCode = If(c.Request.Url.AbsolutePath = "/ok" Or c.Request.Url.AbsolutePath = "/slow", 200, 404)
-                                                      c.Response.Close()
-                                                  Catch ex As Exception
-                                                  End Try
-                                              End While
+                                              Try
+                                                  While True
+                                                      Using c = Listener.AcceptTcpClient(), r As New StreamReader(c.GetStream())
+                                                          Dim path As String = r.ReadLine().Split(" "c)(1)
+                                                          Dim agent As String = ""
+                                                          Dim line As String = r.ReadLine()
+                                                          While line <> ""
+                                                              If line.StartsWith("User-Agent:") Then agent = line.Substring(11).Trim
+                                                              line = r.ReadLine()
+                                                          End While
+                                                          Seen.Enqueue(path & " " & agent)
+                                                          If path = "/slow" Then Threading.Thread.Sleep(1500)
+                                                          Dim answer As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 " & If(path = "/ok" Or path = "/slow", "200 OK", "404 Not Found") & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
+                                                          c.GetStream().Write(answer, 0, answer.Length)
+                                                      End Using
+                                                  End While
+                                              Catch ex As Exception
+                                              End Try
                                           End Sub)
             Worker.Start()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Listener.Close()
+            Listener.Stop()
             Worker.Join(5000)
         End Sub
     End Class

@@ -46,6 +46,8 @@ Public Class ViewTests
         Assert.Equal(PublicStuff.QSBackColor, f.lstMain.Items(0).BackColor)
         Assert.Equal("1 found", f.lSearchResultsStatus.Text)
         Assert.True(f.btnQSClear.Visible)
+        Raise(f.lblInfoDescription, "OnGotFocus", EventArgs.Empty)
+        Assert.True(f.lstMain.Focused)
         f.Close()
     End Sub
 
