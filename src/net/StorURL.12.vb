@@ -44,9 +44,6 @@ Partial Public Class StorURL
             statusPercentage.Text = Math.Round(i / items.Length * 100).ToString & "%"
             Application.DoEvents()
             If abortScan Then Exit For
-            While lvi.SubItems.Count < 3
-                lvi.SubItems.Add("")
-            End While
             If rescan Or lvi.SubItems(2).Text <> "OK" Then
                 Dim result As String = CheckURL(lvi.SubItems(1).Text, lvi.Text)
                 lvi.SubItems(2).Text = result
