@@ -58,7 +58,7 @@ namespace StorURL.Tests
                 TestDb.AnswerMessage(DialogResult.Yes);
                 TestDb.Click(f, "setAsDefaultDatabaseToolStripMenuItem");
             }
-            using (StorURLForm f = new StorURLForm(new string[0]))
+            using (StorURLForm f = TestDb.Started(new StorURLForm(new string[0])))
             {
                 Assert.Equal("StorURL - " + file, f.Text);
             }

@@ -29,7 +29,7 @@ namespace StorURL.Tests
             try
             {
                 TestDb.AnswerMessage(DialogResult.No);
-                using (StorURLForm f = new StorURLForm(new string[0]))
+                using (StorURLForm f = TestDb.Started(new StorURLForm(new string[0])))
                 {
                     Assert.False(File.Exists(expected));
                     Assert.Empty(TestDb.Get<TreeView>(f, "tvMain").Nodes);
@@ -37,7 +37,7 @@ namespace StorURL.Tests
 
                 string seen = null;
                 TestDb.AnswerMessage(DialogResult.Yes, s => seen = s);
-                using (StorURLForm f = new StorURLForm(new string[0]))
+                using (StorURLForm f = TestDb.Started(new StorURLForm(new string[0])))
                 {
                     Assert.Contains(expected, seen);
                     Assert.Equal("StorURL - " + expected, f.Text);

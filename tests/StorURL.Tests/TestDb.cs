@@ -1,4 +1,5 @@
 using System;
+using System.ComponentModel;
 using System.Data.SQLite;
 using System.Diagnostics;
 using System.IO;
@@ -59,7 +60,18 @@ namespace StorURL.Tests
             if (file == null) { file = NewFile(); }
             if (!File.Exists(file)) { SQLiteConnection.CreateFile(file); }
             NewProfile();
-            return new StorURLForm(new[] { "--database", file }.Concat(args).ToArray());
+            return Started(new StorURLForm(new[] { "--database", file }.Concat(args).ToArray()));
+        }
+
+        /// <summary>
+        /// Waits until the splash screen, which closes on its own thread a little after the start,
+        /// is gone: Mono's forms are not safe to use while another thread closes one.
+        /// </summary>
+        public static StorURLForm Started(StorURLForm f)
+        {
+            BackgroundWorker splash = Get<BackgroundWorker>(f, "SplashWorker");
+            WaitFor(() => splash == null || !splash.IsBusy);
+            return f;
         }
 
         public static T Get<T>(object o, string name)

@@ -246,7 +246,7 @@ namespace StorURL.Tests
             {
                 new XmlSerializer(typeof(StorURLSettings)).Serialize(writer, new StorURLSettings() { HideOnStartup = true, MinimizeToTray = true });
             }
-            using (StorURLForm f = new StorURLForm(new[] { "--database", file }))
+            using (StorURLForm f = TestDb.Started(new StorURLForm(new[] { "--database", file })))
             {
                 Assert.True(TestDb.WaitFor(() => !f.Visible));
                 Assert.True(TestDb.Get<NotifyIcon>(f, "trayIcon").Visible);
