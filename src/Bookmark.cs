@@ -71,5 +71,14 @@ namespace StorURL
                 return ms.ToArray();
             }
         }
+
+        /// <summary>
+        /// The URL: tree nodes hold a bookmark, or just its URL, in their Tag, and the floating tree
+        /// view opens Tag.ToString() in the browser.
+        /// </summary>
+        public override string ToString()
+        {
+            return URL;
+        }
     }
 }
