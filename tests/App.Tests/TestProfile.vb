@@ -33,8 +33,12 @@ Public Module TestProfile
         Return file
     End Function
 
-    ''' <summary>Shows the main form as the program does, so that its Load runs.</summary>
+    ''' <summary>
+    ''' Shows the main form as the program does, so that its Load runs; its background workers report
+    ''' back on this thread, as on the program's (xunit's own context would send them to the pool).
+    ''' </summary>
     Public Function OpenForm() As StorURL.net.StorURL
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim f As New StorURL.net.StorURL
         f.Show()
         Application.DoEvents()

@@ -65,10 +65,12 @@ namespace StorURL.Tests
 
         /// <summary>
         /// Waits until the splash screen, which closes on its own thread a little after the start,
-        /// is gone: Mono's forms are not safe to use while another thread closes one.
+        /// is gone: Mono's forms are not safe to use while another thread closes one. The form's later
+        /// background workers report back on this thread, as on the program's.
         /// </summary>
         public static StorURLForm Started(StorURLForm f)
         {
+            System.Threading.SynchronizationContext.SetSynchronizationContext(new WindowsFormsSynchronizationContext());
             BackgroundWorker splash = Get<BackgroundWorker>(f, "SplashWorker");
             WaitFor(() => splash == null || !splash.IsBusy);
             return f;
