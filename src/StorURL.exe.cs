@@ -337,8 +337,8 @@ namespace StorURL
         /// <summary>
         /// Reads arguments as switch and value pairs: any argument following one that starts with
         /// "--" becomes that switch's value. For example, "--db a.db" stores "--db" mapped to
-        /// "a.db". A trailing switch gets no value. In "--a --b x", "--a" gets "--b" as its value,
-        /// and "--b" gets "x".
+        /// "a.db". A trailing switch gets an empty value. In "--a --b x", "--a" gets "--b" as its
+        /// value, and "--b" gets "x".
         /// </summary>
         private void ParseArguments(string[] args)
         {
@@ -353,6 +353,10 @@ namespace StorURL
                         arguments.Add(switchname, arg);
                     }
                     switchname = arg;
+                }
+                if (switchname.StartsWith("--"))
+                {
+                    arguments.Add(switchname, "");
                 }
             }
         }

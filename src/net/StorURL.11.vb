@@ -79,6 +79,19 @@ Partial Public Class StorURL
         Dim ofd As New OpenFileDialog
         ofd.Filter = "StorURL Backup (*.zip)|*.zip"
         If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            ' The profile is emptied only once the backup is known to be a readable zip.
+            Dim readable As Boolean = False
+            Try
+                Using backup As New ICSharpCode.SharpZipLib.Zip.ZipFile(ofd.FileName)
+                    readable = backup.TestArchive(True)
+                End Using
+            Catch ex As ICSharpCode.SharpZipLib.Zip.ZipException
+            End Try
+            If Not readable Then
+                MessageBox.Show(ofd.FileName & " is not a readable StorURL backup, so nothing was restored.", "Restore failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ofd.Dispose()
+                Exit Sub
+            End If
             Dim path As String = asp & "\Profiles\" & UserName
             For Each folder As String In IO.Directory.GetDirectories(path)
                 IO.Directory.Delete(folder, True)

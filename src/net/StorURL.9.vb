@@ -101,14 +101,16 @@ Partial Public Class StorURL
             If parent IsNot Nothing Then folder = parent.Tag.ToString.TrimEnd("\"c)
             Dim tn As New TreeNode(SafeFileName(frm.txtTitle.Text))
             tn.Tag = folder & "\" & tn.Text
-            Directory.CreateDirectory(tn.Tag.ToString)
-            If parent Is Nothing Then
-                tvwMain.Nodes.Add(tn)
-            Else
-                parent.Nodes.Add(tn)
-                parent.Expand()
+            If Not CategoryInUse(tn.Tag.ToString) Then
+                Directory.CreateDirectory(tn.Tag.ToString)
+                If parent Is Nothing Then
+                    tvwMain.Nodes.Add(tn)
+                Else
+                    parent.Nodes.Add(tn)
+                    parent.Expand()
+                End If
+                tvwMain.SelectedNode = tn
             End If
-            tvwMain.SelectedNode = tn
         End If
         frm.Dispose()
     End Sub
@@ -122,13 +124,25 @@ Partial Public Class StorURL
         If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK And SafeFileName(frm.txtTitle.Text) <> tn.Text Then
             Dim oldPath As String = tn.Tag.ToString.TrimEnd("\"c)
             Dim newPath As String = oldPath.Substring(0, oldPath.Length - tn.Text.Length) & SafeFileName(frm.txtTitle.Text)
-            Directory.Move(oldPath, newPath)
-            tn.Text = SafeFileName(frm.txtTitle.Text)
-            RetagNodes(tn, oldPath, newPath)
-            tvwMain_AfterSelect(tvwMain, New TreeViewEventArgs(tn))
+            If Not CategoryInUse(newPath) Then
+                Directory.Move(oldPath, newPath)
+                tn.Text = SafeFileName(frm.txtTitle.Text)
+                RetagNodes(tn, oldPath, newPath)
+                tvwMain_AfterSelect(tvwMain, New TreeViewEventArgs(tn))
+            End If
         End If
         frm.Dispose()
     End Sub
+
+    ''' <summary>
+    ''' True, once a message has said so, when the folder a new or renamed category would take is
+    ''' there already.
+    ''' </summary>
+    Private Function CategoryInUse(ByVal folder As String) As Boolean
+        If Not Directory.Exists(folder) Then Return False
+        MessageBox.Show("There is already a category named " & Path.GetFileName(folder) & " here. Please choose another name.", "Category name in use", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return True
+    End Function
 
     ''' <summary>
     ''' The node and those under it get their folders' new paths.
@@ -201,6 +215,9 @@ Partial Public Class StorURL
             Dim lvi As ListViewItem = dragItem
             dragItem = Nothing
             lstMain.DoDragDrop(lvi, DragDropEffects.Move Or DragDropEffects.Copy)
+            ' Mono's list is still in its own mouse-move here, which reads the dragged row's index
+            ' after this returns: the row of a moved site goes once that has returned.
+            If Not File.Exists(lvi.Tag.ToString) Then BeginInvoke(New MethodInvoker(AddressOf lvi.Remove))
         End If
     End Sub
 
@@ -230,7 +247,6 @@ Partial Public Class StorURL
             File.Copy(lvi.Tag.ToString, target)
         Else
             File.Move(lvi.Tag.ToString, target)
-            lvi.Remove()
         End If
     End Sub
 #End Region

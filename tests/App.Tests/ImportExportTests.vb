@@ -199,6 +199,33 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
+    Public Sub RestoreOfAFileThatIsNoReadableZipLeavesTheProfile()
+        TestProfile.Reset()
+        TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/")
+        Dim notZip As String = Path.Combine(Path.GetTempPath(), "vb-not-a.zip")
+        Dim damaged As String = Path.Combine(Path.GetTempPath(), "vb-damaged.zip")
+        File.WriteAllText(notZip, "not a zip")
+        File.Delete(damaged)
+        Dim f = TestProfile.OpenForm()
+        AnswerFileDialog(damaged)
+        f.mnuBackup.PerformClick()
+        ' The first byte of the first entry's data, after its header, name and extra field.
+        Dim bytes As Byte() = File.ReadAllBytes(damaged)
+        Dim at As Integer = 30 + BitConverter.ToUInt16(bytes, 26) + BitConverter.ToUInt16(bytes, 28)
+        bytes(at) = bytes(at) Xor CByte(255)
+        File.WriteAllBytes(damaged, bytes)
+        For Each bad As String In {notZip, damaged}
+            Dim seen As String = ""
+            AnswerFileDialog(bad)
+            AnswerMessage(DialogResult.OK, Sub(s) seen = s)
+            f.mnuRestore.PerformClick()
+            Assert.Contains("not a readable", seen)
+            Assert.Equal(":http://docs.example/", Site("Work", "Docs")(1))
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub GeneratesHtmlOfTheSelectedCategoryAndOfAll()
         TestProfile.Reset()
         TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/", "Manuals")

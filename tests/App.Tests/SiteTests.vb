@@ -154,6 +154,28 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub NewOrRenamedCategoryTakingANameInUseIsRefused()
+        TestProfile.Reset()
+        TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/")
+        Directory.CreateDirectory(SitePath("News"))
+        Dim f = Open("Work")
+        For Each command As MenuItem In {f.mnuNewMain, f.mnuRenameCategory}
+            Dim seen As String = ""
+            TestProfile.OnDialog(Of AddCategory)(Sub(d)
+                                                     d.txtTitle.Text = "News"
+                                                     d.cmdOK.PerformClick()
+                                                 End Sub)
+            AnswerMessage(DialogResult.OK, Sub(s) seen = s)
+            command.PerformClick()
+            Assert.Contains("News", seen)
+        Next
+        Assert.Equal({"News", "Work"}, f.tvwMain.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(s) s))
+        Assert.Equal({"News", "Work"}, Directory.GetDirectories(TestProfile.ProfilePath).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(s) s))
+        Assert.True(File.Exists(SitePath("Work", "Docs")))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub SelectingASiteEnablesItsCommandsDoubleClickPreviewsAndDragMovesIt()
         TestProfile.Reset()
         TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/")
@@ -166,9 +188,22 @@ Public Class SiteTests
         f.mnuViewPreview.PerformClick()
         Raise(f.lstMain, "OnDoubleClick", EventArgs.Empty)
         Assert.Equal("http://docs.example/", f.cboGoBox.Text)
+        ' The drag is made through the X server, as the mouse makes it; Mono hands what a control
+        ' throws meanwhile to ThreadException.
+        Dim thrown As Exception = Nothing
+        Dim onThrow As Threading.ThreadExceptionEventHandler = Sub(s, e) thrown = e.Exception
+        AddHandler Application.ThreadException, onThrow
         Dim news = TestProfile.NodeByText(f.tvwMain.Nodes, "News")
         Dim pt = f.tvwMain.PointToScreen(New Point(news.Bounds.X + 2, news.Bounds.Y + 2))
-        Raise(f.tvwMain, "OnDragDrop", New DragEventArgs(New DataObject(f.lstMain.Items(0)), 0, pt.X, pt.Y, DragDropEffects.All, DragDropEffects.Move))
+        Dim row = f.lstMain.PointToScreen(New Point(f.lstMain.Items(0).Bounds.X + 5, f.lstMain.Items(0).Bounds.Y + 5))
+        Using drag = Process.Start("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.2 mousemove {2} {3} sleep 0.2 mousemove {4} {5} sleep 0.5 mouseup 1", row.X, row.Y, (row.X + pt.X) \ 2, (row.Y + pt.Y) \ 2, pt.X, pt.Y))
+            While Not drag.HasExited
+                Application.DoEvents()
+            End While
+        End Using
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, onThrow
+        Assert.Null(thrown)
         Assert.True(File.Exists(SitePath("News", "Docs")))
         Assert.False(File.Exists(SitePath("Work", "Docs")))
         Assert.Empty(f.lstMain.Items)

@@ -194,7 +194,7 @@ namespace StorURL.Tests
         [Fact]
         public void TreeviewArgumentOpensTheFloatingTreeviewWhichSelectsInTheMainTree()
         {
-            using (StorURLForm f = TestDb.Open(null, "--treeview", "1"))
+            using (StorURLForm f = TestDb.Open(null, "--treeview"))
             {
                 FloatingTreeview ftv = TestDb.Get<FloatingTreeview>(f, "ftv");
                 Assert.True(ftv.Visible);
