@@ -8,8 +8,8 @@ Public Class AddSite
 
     Private Sub EnterPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTitle.KeyDown, txtURL.KeyDown
         ' The form sets no AcceptButton, so Enter in the title or URL box closes it with OK from
-        ' here.
-        If e.KeyCode = Keys.Enter Then Me.DialogResult = Windows.Forms.DialogResult.OK
+        ' here, as Save does while it is enabled.
+        If e.KeyCode = Keys.Enter And cmdOK.Enabled Then Me.DialogResult = Windows.Forms.DialogResult.OK
         If e.Control And e.KeyCode = Keys.A Then CType(sender, TextBox).SelectAll()
     End Sub
 
@@ -20,8 +20,7 @@ Public Class AddSite
         Try
             Dim w As New WebClient()
             Dim webPage() As Byte = w.DownloadData(txtURL.Text)
-            ' ASCII turns every byte above 127 into "?", so accented page text comes out altered.
-            Dim text As String = System.Text.Encoding.ASCII.GetString(webPage)
+            Dim text As String = System.Text.Encoding.UTF8.GetString(webPage)
             Dim title As String = ParseTitle(text)
             txtTitle.Text = title
             ' The description is appended to whatever is already typed, while the title is
@@ -63,7 +62,7 @@ Public Class AddSite
         startCount = 0
         endCount = 0
         'find start and end of the data
-        startCount = d.ToLower.IndexOf("contents=") + 10
+        startCount = d.ToLower.IndexOf("content=") + 9
         endCount = d.ToLower.IndexOf(Chr(34), startCount)
         'and return it
         Return d.Substring(startCount, endCount - startCount)
@@ -81,7 +80,7 @@ Public Class AddSite
         startCount = 0
         endCount = 0
         'find start and end of the data
-        startCount = d.ToLower.IndexOf("contents=") + 10
+        startCount = d.ToLower.IndexOf("content=") + 9
         endCount = d.ToLower.IndexOf(Chr(34), startCount)
         'and return it
         Return d.Substring(startCount, endCount - startCount)
@@ -92,7 +91,7 @@ Public Class AddSite
     End Sub
 
     Private Function IsValidUrl(ByVal url As String) As Boolean
-        Return Regex.IsMatch(url, "(http|ftp|https)://([\w-]+\.)+(/[\w- ./?%&=]*)?")
+        Return Regex.IsMatch(url, "^(http|ftp|https)://[\w-]+(\.[\w-]+)*(:\d+)?([/?#].*)?$")
     End Function
 
     Private Sub LoadEnglish()

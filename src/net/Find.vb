@@ -106,7 +106,7 @@ Public Class Find
         For Each filename In Directory.GetFiles(folder)
             ' Category label is the path after the profile folder, e.g.
             ' "...\Profiles\<user>\Work\Tools" gives "Work\Tools".
-            localFolder = folder.Substring(folder.LastIndexOf(UserName) + UserName.Length + 1)
+            localFolder = folder.Substring(folder.IndexOf("\Profiles\" & UserName) + UserName.Length + 11)
             SearchFile(filename, localFolder, needle, search_title, search_url, search_description, chkCaseSensitive.Checked)
         Next
 
@@ -123,7 +123,7 @@ Public Class Find
         'first, scan for links in this folder
         If Not isRootFolder Then
             For Each filename In Directory.GetFiles(parentfolder)
-                localFolder = parentfolder.Substring(parentfolder.LastIndexOf(UserName) + UserName.Length + 1)
+                localFolder = parentfolder.Substring(parentfolder.IndexOf("\Profiles\" & UserName) + UserName.Length + 11)
                 SearchFile(filename, localFolder, needle, search_title, search_url, search_description, chkCaseSensitive.Checked)
             Next
         End If
@@ -353,11 +353,12 @@ Public Class Find
 
     End Sub
     ''' <summary>
-    ''' Needs a selected result row. For the default browser, the URL itself is the file to start,
-    ''' so the shell opens it with its associated program. For the other choices, the configured
-    ''' browser executable gets the URL as its argument.
+    ''' Does nothing without a selected result row. For the default browser, the URL itself is the
+    ''' file to start, so the shell opens it with its associated program. For the other choices, the
+    ''' configured browser executable gets the URL as its argument.
     ''' </summary>
     Private Sub OpenURL(ByVal WhatBrowser As BrowserTypes)
+        If lstResults.SelectedItems.Count = 0 Then Exit Sub
 
         Dim psInfo As New ProcessStartInfo
         Dim URI As String
@@ -537,7 +538,7 @@ Public Class Find
 
     Private Sub mnuCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCopy.Click
 
-        Clipboard.SetText(lstResults.SelectedItems.Item(0).SubItems.Item(2).Text)
+        If lstResults.SelectedItems.Count > 0 Then Clipboard.SetText(lstResults.SelectedItems.Item(0).SubItems.Item(2).Text)
 
     End Sub
 End Class

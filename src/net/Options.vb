@@ -78,6 +78,9 @@ Public Class Options
         lblCaption07.Enabled = chkPassword.Checked
         lblCaption08.Enabled = chkPassword.Checked
         If chkPassword.Checked = False Then cmdOK.Enabled = True
+        ' Turned on by the user, protection needs the same password in both boxes, as in
+        ' txtPassword_TextChanged.
+        If chkPassword.Checked And Visible Then cmdOK.Enabled = lblCheckBox.Visible
     End Sub
 
     Private Sub txtPath_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtIEPath.KeyDown, txtFFPath.KeyDown, txtOpPath.KeyDown, txtMozPath.KeyDown, txtOtherPath.KeyDown
@@ -169,8 +172,8 @@ Public Class Options
 
         Dim Proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(fqPath)
         ' This blocks the UI thread until the editor exits, which is why the prompt above asks the
-        ' user to close it.
-        Proc.WaitForExit()
+        ' user to close it. An editor that was already running starts no new process to wait for.
+        If Proc IsNot Nothing Then Proc.WaitForExit()
 
         Dim sr As New IO.StreamReader(fqPath)
         ' The file as saved by the editor becomes both StyleSheet and the text box contents.

@@ -168,6 +168,7 @@ Partial Public Class StorURL
             Exit Function
 
             Finally
+                If myHttpWebResponse IsNot Nothing Then myHttpWebResponse.Close()
                 If LogScans And LogFile IsNot Nothing Then
                 logfile.Close()
                 logfile.Dispose()
@@ -177,7 +178,7 @@ Partial Public Class StorURL
 
     Public Function IsValidUrl(ByVal url As String) As Boolean
 
-        Return Regex.IsMatch(url, "(http|ftp|https)://([\w-]+\.)+(/[\w- ./?%&=]*)?")
+        Return Regex.IsMatch(url, "^(http|ftp|https)://[\w-]+(\.[\w-]+)*(:\d+)?([/?#].*)?$")
 
     End Function
 
@@ -188,7 +189,8 @@ Partial Public Class StorURL
 
     Private Sub NewFindDialog()
         FindDialog = New Find(searchWindowWidth, searchWindowHeight)
-        FindDialog.selectedPath = tvwMain.SelectedNode.Tag.ToString
+        If tvwMain.SelectedNode IsNot Nothing Then FindDialog.selectedPath = tvwMain.SelectedNode.Tag.ToString
+        FindDialog.chkSelectedCat.Enabled = FindDialog.selectedPath IsNot Nothing
         FindDialog.MinimumSize = New Size(FindDialog.Width, 132)
         FindDialog.Height = 132
         If FindDialog.ShowDialog(Me) = Windows.Forms.DialogResult.Yes Then

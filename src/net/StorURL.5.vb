@@ -313,6 +313,7 @@ Partial Public Class StorURL
         Dim path As String = asp & "\Profiles\" & UserName & "\StorURL Imports"
         If Not Directory.Exists(path) Then Directory.CreateDirectory(path)
         Dim reader As New StreamReader(fName)
+        Try
         While reader.Peek <> -1
             Dim line As String = reader.ReadLine
             If line.Length > 0 Then
@@ -320,7 +321,7 @@ Partial Public Class StorURL
                 If parts.Length > 1 Then
                     Dim name As String = parts(0)
                     Dim url As String = parts(1)
-                    Dim desc As String = parts(2)
+                    Dim desc As String = If(parts.Length > 2, parts(2), "")
                     Dim writer As New StreamWriter(path & "\" & SanitizeTitle(name))
                     writer.WriteLine(":" & name)
                     writer.WriteLine(":" & url)
@@ -330,7 +331,9 @@ Partial Public Class StorURL
                 End If
             End If
         End While
+        Finally
         reader.Close()
+        End Try
         reader = Nothing
 
         LoadDatabase(UserName)
@@ -356,6 +359,7 @@ Partial Public Class StorURL
     Private Sub ImportSU2DB(ByVal fName As String)
         Dim reader As New StreamReader(fName)
         Dim path As String = asp & "\Profiles\" & UserName & "\StorURL Imports"
+        Try
         While reader.Peek <> -1
             Dim line As String = reader.ReadLine
             If Not line.StartsWith("#") And line.Length > 0 Then
@@ -374,10 +378,13 @@ Partial Public Class StorURL
             End If
         End While
         LoadDatabase(UserName)
+        Finally
         reader.Close()
+        End Try
         reader = Nothing
 
         reader = New StreamReader(fName)
+        Try
         While reader.Peek <> -1
             Dim line As String = reader.ReadLine
             If Not line.StartsWith("#") And line.Length > 0 Then
@@ -400,7 +407,9 @@ Partial Public Class StorURL
                 End If
             End If
         End While
+        Finally
         reader.Close()
+        End Try
         reader = Nothing
 
         LoadDatabase(UserName)
@@ -457,9 +466,16 @@ Partial Public Class StorURL
             ToSubmit.Add("cboApp", "StorURL " & Application.ProductVersion)
             ToSubmit.Add("regFromApp", "1")
             Dim client As System.Net.WebClient = New System.Net.WebClient
-            ' Runs synchronously, so the interface waits for the reply. A failed request throws
-            ' WebException out of this handler.
-            Dim data() As Byte = client.UploadValues("http://www.lantavia-software.com/appreg2.php", "POST", ToSubmit)
+            ' Runs synchronously, so the interface waits for the reply. A failed request is shown
+            ' as an error.
+            Dim data() As Byte
+            Try
+                data = client.UploadValues("http://www.lantavia-software.com/appreg2.php", "POST", ToSubmit)
+            Catch ex As System.Net.WebException
+                MessageBox.Show("The registration could not be sent:" & vbNewLine & vbNewLine & ex.Message, "Error sending registration", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                client.Dispose()
+                Exit Sub
+            End Try
             Dim ReturnMessage As String = System.Text.Encoding.ASCII.GetString(data)
             ' A reply starting with "Please fill out" is treated as missing fields, and any other
             ' reply is shown as received.

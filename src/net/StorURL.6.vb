@@ -26,7 +26,7 @@ Partial Public Class StorURL
         For Each curfile In Directory.GetFiles(userpath)
 
             importbgw.ReportProgress(0, curfile)
-            If curfile.EndsWith(".url") Then
+            If curfile.EndsWith(".url", StringComparison.OrdinalIgnoreCase) Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
                 tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
                 cursor = tempstring
@@ -53,8 +53,9 @@ Partial Public Class StorURL
     Private Sub ImportWorkerDone(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         If wait IsNot Nothing Then
             wait.iamsafetoclose = True
-            wait.DialogResult = Windows.Forms.DialogResult.OK
+            wait.DialogResult = If(e.Error Is Nothing, Windows.Forms.DialogResult.OK, Windows.Forms.DialogResult.Abort)
         End If
+        If e.Error IsNot Nothing Then MessageBox.Show("The bookmarks could not be imported:" & vbNewLine & vbNewLine & e.Error.Message, "Import failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     Private Sub ImportWorkerReportProgress(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
@@ -139,7 +140,7 @@ Partial Public Class StorURL
 
             Dim webClient As New System.Net.WebClient()
             Dim response As Byte() = webClient.UploadValues("http://suonline.example/sync.php", postData)
-            Dim responseText As String = System.Text.Encoding.ASCII.GetString(response)
+            Dim responseText As String = System.Text.Encoding.UTF8.GetString(response)
 
             If responseText.StartsWith("ERR") Then
                 Dim dbr As DialogResult = MessageBox.Show("An error has occured. Information is as follows:" & vbNewLine & vbNewLine & responseText.Substring(4) & vbNewLine & vbNewLine & "Would you like to try again?", "Error synchronizing", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
@@ -192,7 +193,7 @@ Partial Public Class StorURL
 
         For Each curfile In Directory.GetFiles(userpath)
 
-            If curfile.EndsWith(".url") Then
+            If curfile.EndsWith(".url", StringComparison.OrdinalIgnoreCase) Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
                 tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
                 cursor = tempstring
@@ -238,7 +239,8 @@ Partial Public Class StorURL
             Next
             pform.Controls.Add(lbProfiles)
 
-            If pform.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            ' This runs on the import worker, so the dialog is shown on the window's own thread.
+            If CType(Invoke(New Func(Of DialogResult)(Function() pform.ShowDialog(Me))), DialogResult) = Windows.Forms.DialogResult.Cancel Then Exit Sub
             userpath = userpath & lbProfiles.Text & "\bookmarks.html"
             If Not File.Exists(userpath) Then
                 MessageBox.Show("There are no bookmarks contained in that profile. Operation failed.", "Operation Failure", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -266,6 +268,7 @@ Partial Public Class StorURL
         Dim currCategory As String = ""
         Dim curname As String
 
+        Try
         While srInit.Peek <> -1
             'Read the next line
             curname = srInit.ReadLine()
@@ -292,7 +295,7 @@ Partial Public Class StorURL
                 Dim favURL As String
                 Dim favName As String
 
-                Dim urlpos1 As Integer = curname.IndexOf("<a href=") + 10
+                Dim urlpos1 As Integer = curname.ToLower.IndexOf("<a href=") + 9
                 Dim urlpos2 As Integer = curname.IndexOf(Chr(34), urlpos1)
 
                 favURL = curname.Substring(urlpos1, urlpos2 - urlpos1)
@@ -315,8 +318,9 @@ Partial Public Class StorURL
                 End If
             End If
         End While
-
+        Finally
         srInit.Close()
+        End Try
         srInit = Nothing
 
     End Sub
@@ -331,7 +335,8 @@ Partial Public Class StorURL
                 Dim ofd As New OpenFileDialog
                 ofd.Filter = "Opera Hotlist|*.adr"
                 ofd.InitialDirectory = "C:\Program Files\Opera\profile"
-                If ofd.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+                ' This runs on the import worker, so the dialog is shown on the window's own thread.
+                If CType(Invoke(New Func(Of DialogResult)(Function() ofd.ShowDialog(Me))), DialogResult) = Windows.Forms.DialogResult.Cancel Then Exit Sub
                 proffile = ofd.FileName
             End If
         End If
@@ -555,6 +560,10 @@ Partial Public Class StorURL
         btnCopy.ToolTipText = "Copy Site"
         btnPaste.ToolTipText = "Paste Site"
         btnBrowser.ToolTipText = "Preview Window"
+
+        mnuPNewsite.Text = "Site"
+        mnuPNewCat.Text = "Main Category"
+        mnuPNewSub.Text = "Sub Category"
 
     End Sub
 

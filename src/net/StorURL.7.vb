@@ -65,8 +65,10 @@ Partial Public Class StorURL
             Dim fullfilename As String = FavFolder & parentFolder.Replace(startFolder, "") & thesite.Substring(thesite.LastIndexOfAny("\/".ToCharArray)) & ".url"
             PublicStuff.WriteINI("InternetShortcut", "URL", res, fullfilename)
             PublicStuff.WriteINI("InternetShortcut", "Description", res2, fullfilename)
-            ' The field counter restarts for each site file.
+            ' The field counter and the fields restart for each site file.
             counter = 0
+            res = ""
+            res2 = ""
         Next
     End Sub
     ''' <summary>
@@ -98,7 +100,7 @@ Partial Public Class StorURL
     Private Sub ImportSingle()
         Dim singleimport As New ImportSingle
         If singleimport.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            If singleimport.Path.EndsWith(".url") Then
+            If singleimport.Path.EndsWith(".url", StringComparison.OrdinalIgnoreCase) Then
                 Dim currentitem As String = singleimport.Path.Substring(singleimport.Path.LastIndexOfAny("\/".ToCharArray) + 1)
                 ' Strips the extension: "C:\Fav\News.url" gives the name "News".
                 currentitem = currentitem.Substring(0, currentitem.LastIndexOf("."))

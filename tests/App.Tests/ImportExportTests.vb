@@ -86,9 +86,17 @@ Public Class ImportExportTests
         Directory.CreateDirectory(Path.Combine(fav, "Sub"))
         File.WriteAllText(Path.Combine(fav, "Five.url"), Lines("[InternetShortcut]", "URL=http://five.example/"))
         File.WriteAllText(Path.Combine(fav, "Sub", "Six.url"), Lines("[InternetShortcut]", "URL=http://six.example/"))
+        ' With two Firefox profiles the import asks which one, on the window's own thread.
+        Directory.CreateDirectory(Path.Combine(appData, "Mozilla", "Firefox", "Profiles", "y.other"))
+        Dim onWindowThread As New List(Of Boolean)
         Dim f = TestProfile.OpenForm()
         Try
             Wizard(f, Function(d) d.optIE)
+            OnForm(Function(x) x.Text = "Choose Your Profile", Sub(p)
+                                                                  onWindowThread.Add(Not p.InvokeRequired)
+                                                                  p.Controls.OfType(Of ListBox).Single().SelectedItem = "x.default"
+                                                                  p.DialogResult = DialogResult.OK
+                                                              End Sub)
             Wizard(f, Function(d) d.optFirefox)
             Wizard(f, Function(d) d.optOpera)
             For Each category In {"IE Favorites", "VB45 Import", "Sub", "Firefox Imports", "Opera Imports"}
@@ -108,6 +116,22 @@ Public Class ImportExportTests
             Wizard(f, Function(d) d.optOpera)
             Assert.StartsWith("Operation failed: Could not find the Opera hotlist file.", asked)
             Assert.Empty(Directory.GetFiles(Path.Combine(TestProfile.ProfilePath, "Opera Imports")))
+
+            ' Yes asks for the file, on the window's own thread.
+            Dim moved As String = Path.Combine(appData, "moved.adr")
+            File.WriteAllText(moved, Lines("#URL", vbTab & "NAME=Seven", vbTab & "URL=http://seven.example/"))
+            AnswerMessage(DialogResult.Yes)
+            OnForm(Function(x) x.GetType().Name = "DialogForm", Sub(d) onWindowThread.Add(Not d.InvokeRequired))
+            AnswerFileDialog(moved)
+            Wizard(f, Function(d) d.optOpera)
+            Assert.Equal({":Seven", ":http://seven.example/"}, Site("Opera Imports", "Seven").Take(2))
+            Assert.Equal({True, True}, onWindowThread)
+
+            ' An import that fails says so.
+            Directory.Delete(Path.Combine(appData, "Mozilla"), True)
+            AnswerMessage(DialogResult.OK, Sub(t) asked = t)
+            Wizard(f, Function(d) d.optFirefox)
+            Assert.StartsWith("Import failed: The bookmarks could not be imported:", asked)
         Finally
             f.Close()
             Directory.Delete(fav, True)
@@ -119,7 +143,7 @@ Public Class ImportExportTests
         TestProfile.Reset()
         Dim dir As String = Path.Combine(Path.GetTempPath(), "vb45-udb")
         Directory.CreateDirectory(dir)
-        File.WriteAllText(Path.Combine(dir, "links.udb"), Lines("Alpha|http://alpha.example/|First", "Beta|http://beta.example/|Second"))
+        File.WriteAllText(Path.Combine(dir, "links.udb"), Lines("Alpha|http://alpha.example/|First", "Beta|http://beta.example/|Second", "Epsilon|http://epsilon.example/"))
         File.WriteAllText(Path.Combine(dir, "sitedb.udb"), Lines("# StorURL 2", "+Work", "-Work\Tools|Work", "=Gamma|http://gamma.example/|Third|0|Work", "=Delta|http://delta.example/|Fourth|0|Work\Tools"))
         Dim f = TestProfile.OpenForm()
         For Each db In {"links.udb", "sitedb.udb"}
@@ -127,6 +151,7 @@ Public Class ImportExportTests
             Wizard(f, Function(d) d.optStorURL)
         Next
         Assert.Equal({":Beta", ":http://beta.example/", ":Second"}, Site("StorURL Imports", "Beta"))
+        Assert.Equal({":Epsilon", ":http://epsilon.example/", ":"}, Site("StorURL Imports", "Epsilon"))
         Assert.Equal({":Gamma", ":http://gamma.example/", ":Third"}, Site("StorURL Imports", "Work", "http___gamma_example_"))
         Assert.Equal(":Delta", Site("StorURL Imports", "Work", "Tools", "http___delta_example_")(0))
         Assert.NotNull(TestProfile.NodeByText(f.tvwMain.Nodes, "Tools"))
@@ -136,7 +161,7 @@ Public Class ImportExportTests
     <Fact>
     Public Sub ExportToStorURLOnlineThenImportBringsTheSitesBack()
         TestProfile.Reset()
-        TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/", "Manuals")
+        TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/", "Manuels à jour")
         TestProfile.AddSiteFile("Work\Tools", "Compiler", "http://cc.example/")
         Dim data As String = Path.Combine(Path.GetTempPath(), "vb45-stub")
         If Directory.Exists(data) Then Directory.Delete(data, True)
@@ -167,7 +192,7 @@ Public Class ImportExportTests
             account("ann", "pw")
             Wizard(f, Function(d) d.optSUOnline)
             Dim docs = Site("SUOnline", "ann", "Docs")
-            Assert.Equal({":Docs", ":http://docs.example/", ":Manuals"}, docs.Take(3))
+            Assert.Equal({":Docs", ":http://docs.example/", ":Manuels à jour"}, docs.Take(3))
             Assert.Contains("Online Category: Work", docs)
             Assert.Contains("Online Category: Work\Tools", Site("SUOnline", "ann", "Compiler"))
             Assert.NotNull(TestProfile.NodeByText(f.tvwMain.Nodes, "ann"))

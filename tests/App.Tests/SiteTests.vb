@@ -23,7 +23,7 @@ Public Class SiteTests
     End Function
 
     <Fact>
-    Public Sub NewSiteIsListedAtOnceAndAnEmptyTitleTakesTheUrl()
+    Public Sub NewSiteIsListedAtOnceAndEnterSavesOnlyWithATitle()
         TestProfile.Reset()
         TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/")
         Dim f = Open("Work")
@@ -36,15 +36,17 @@ Public Class SiteTests
         f.mnuNewSite.PerformClick()
         Assert.Equal({"Docs", "Wiki"}, Titles(f))
         Assert.Equal({":Wiki", ":http://wiki.example/", ":Team"}, File.ReadAllLines(SitePath("Work", "Wiki")))
-        Dim saveEnabled As Boolean = True
+        Dim enterWithoutTitle As DialogResult = DialogResult.OK
         TestProfile.OnDialog(Of AddSite)(Sub(d)
                                              d.txtURL.Text = "http://blank.example/"
-                                             saveEnabled = d.cmdOK.Enabled
+                                             Raise(d.txtURL, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                                             enterWithoutTitle = d.DialogResult
+                                             d.txtTitle.Text = "Blank"
                                              Raise(d.txtURL, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                                          End Sub)
         Raise(f.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(f.btnNew))
-        Assert.False(saveEnabled)
-        Assert.Equal({"Docs", "http://blank.example/", "Wiki"}, Titles(f))
+        Assert.Equal(DialogResult.None, enterWithoutTitle)
+        Assert.Equal({"Blank", "Docs", "Wiki"}, Titles(f))
         f.Close()
     End Sub
 

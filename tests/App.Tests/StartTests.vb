@@ -89,6 +89,13 @@ Public Class StartTests
                                               d.chkSelectedCat.Checked = selectedOnly
                                               d.cmdSearch.PerformClick()
                                               found.Add(String.Join(",", d.lstResults.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text).OrderBy(Function(s) s)))
+                                              ' The URL label's popup menu with no row selected does nothing.
+                                              Try
+                                                  d.mnuCopy.PerformClick()
+                                                  d.mnuOpenDefault.PerformClick()
+                                              Catch ex As Exception
+                                                  found.Add(ex.Message)
+                                              End Try
                                               d.lstResults.Items(0).Selected = True
                                               found.Add(If(d.lbl_URL.Text = d.lstResults.Items(0).SubItems(2).Text, "shown", d.lbl_URL.Text))
                                               d.Close()

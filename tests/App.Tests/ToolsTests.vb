@@ -209,4 +209,27 @@ Public Class ToolsTests
         Assert.StartsWith("Unable to check for updates: Unable to check for updates, error was:", said(4))
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub RegisterThatCannotReachTheServiceSaysSo()
+        TestProfile.Reset()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", CType(l.LocalEndpoint, Net.IPEndPoint).Port)
+        l.Stop()
+        Dim f = TestProfile.OpenForm()
+        Dim said As String = ""
+        TestProfile.OnDialog(Of Register)(Sub(r)
+                                              r.txtEmail.Text = "ann@mail.example"
+                                              r.DialogResult = DialogResult.OK
+                                          End Sub)
+        AnswerMessage(DialogResult.OK, Sub(t) said = t)
+        Try
+            f.mnuRegister.PerformClick()
+        Finally
+            Net.WebRequest.DefaultWebProxy = Nothing
+        End Try
+        Assert.StartsWith("Error sending registration: The registration could not be sent:", said)
+        f.Close()
+    End Sub
 End Class
