@@ -52,7 +52,7 @@ Partial Public Class StorURL
         postData.Add("bookmarks", rows.ToString)
 
         Dim webClient As New System.Net.WebClient()
-        Dim responseText As String = System.Text.Encoding.ASCII.GetString(webClient.UploadValues("http://suonline.example/sync.php", postData))
+        Dim responseText As String = System.Text.Encoding.ASCII.GetString(webClient.UploadValues("https://suonline.example/sync.php", postData))
         If responseText.StartsWith("ERR") Then
             Dim dbr As DialogResult = MessageBox.Show("An error has occured. Information is as follows:" & vbNewLine & vbNewLine & responseText.Substring(4) & vbNewLine & vbNewLine & "Would you like to try again?", "Error synchronizing", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
             If dbr = Windows.Forms.DialogResult.Yes Then mnuExportSUOnline_Click(sender, e)

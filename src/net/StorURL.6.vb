@@ -139,7 +139,7 @@ Partial Public Class StorURL
             postData.Add("fromdesktop", "requesting from the desktop app")
 
             Dim webClient As New System.Net.WebClient()
-            Dim response As Byte() = webClient.UploadValues("http://suonline.example/sync.php", postData)
+            Dim response As Byte() = webClient.UploadValues("https://suonline.example/sync.php", postData)
             Dim responseText As String = System.Text.Encoding.UTF8.GetString(response)
 
             If responseText.StartsWith("ERR") Then

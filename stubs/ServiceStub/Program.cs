@@ -2,21 +2,26 @@
 // - the update service, http://updates.software-vendor.example/check.php?application=ID (UpdateChecker.cs,
 //   the VB program's CheckUpdatesInvoke): {"latest_version": "a.b.c.d"} for an id in versions.txt,
 //   {"status": "invalid", "message": "..."} for any other id.
-// - StorURL Online, http://suonline.example/sync.php (the VB program's ImportSUOnline and mnuExportSUOnline,
-//   the C# Import > StorURL Online > From Website): a form POST with username, password and fromdesktop
+// - StorURL Online, https://suonline.example/sync.php (the VB program's ImportSUOnline and mnuExportSUOnline;
+//   http:// for the C# Import > StorURL Online > From Website): a form POST with username, password and fromdesktop
 //   answers the account's stored bookmarks, one row a bookmark: title TAB url TAB description (line breaks
 //   written as "[][]") TAB online category, each row ending in "\n". A POST that also holds the form field
 //   "bookmarks" with rows in that form (the export) stores them for the account in place of the old ones
 //   and answers "OK " and their count. Wrong credentials answer "ERR " and the reason.
 // Usage: mono ServiceStub.exe PORT [DATA_FOLDER]
 // It listens on 127.0.0.1:PORT as the programs' HTTP proxy (http_proxy=http://127.0.0.1:PORT), so the full
-// URL arrives in the request line. DATA_FOLDER (by default the folder of ServiceStub.exe) holds versions.txt,
-// accounts.txt (user name TAB password) and bookmarks/<user name>.txt, all read again on every request.
+// URL arrives in the request line. An https address arrives as CONNECT host:443: the stand-in answers it, then
+// speaks TLS itself with the certificate in suonline.pfx (beside ServiceStub.exe), which Mono trusts once
+// `cert-sync --user suonline.pem` has added it to the user's store. DATA_FOLDER (by default the folder of
+// ServiceStub.exe) holds versions.txt, accounts.txt (user name TAB password) and bookmarks/<user name>.txt, all
+// read again on every request.
 using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Net;
+using System.Net.Security;
 using System.Net.Sockets;
+using System.Security.Cryptography.X509Certificates;
 using System.Text;
 using System.Threading;
 
@@ -44,23 +49,38 @@ namespace ServiceStub
             }
         }
 
-        // Reads one request (request line, headers, form body) and writes one answer, then closes.
+        // Reads one request (request line, headers, form body) and writes one answer, then closes. A CONNECT
+        // is answered, and the request that follows inside TLS is served.
         static void Serve(TcpClient client)
         {
             using (client)
-            using (NetworkStream stream = client.GetStream())
+            using (Stream plain = client.GetStream())
             {
+                Stream stream = plain;
+                string scheme = "http://";
                 try
                 {
                     StreamReader reader = new StreamReader(stream, Encoding.ASCII);
-                    string[] requestLine = (reader.ReadLine() ?? "").Split(' ');
-                    if (requestLine.Length < 3) return;
-                    Dictionary<string, string> headers = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
-                    string line;
-                    while (!string.IsNullOrEmpty(line = reader.ReadLine()))
+                    string[] requestLine;
+                    Dictionary<string, string> headers;
+                    while (true)
                     {
-                        int colon = line.IndexOf(':');
-                        if (colon > 0) headers[line.Substring(0, colon).Trim()] = line.Substring(colon + 1).Trim();
+                        requestLine = (reader.ReadLine() ?? "").Split(' ');
+                        if (requestLine.Length < 3) return;
+                        headers = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+                        string line;
+                        while (!string.IsNullOrEmpty(line = reader.ReadLine()))
+                        {
+                            int colon = line.IndexOf(':');
+                            if (colon > 0) headers[line.Substring(0, colon).Trim()] = line.Substring(colon + 1).Trim();
+                        }
+                        if (requestLine[0] != "CONNECT") break;
+                        Write(stream, Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established\r\n\r\n"));
+                        SslStream tls = new SslStream(plain);
+                        tls.AuthenticateAsServer(new X509Certificate2(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "suonline.pfx"), ""));
+                        stream = tls;
+                        scheme = "https://";
+                        reader = new StreamReader(stream, Encoding.ASCII);
                     }
                     string body = "";
                     if (headers.ContainsKey("Content-Length"))
@@ -78,7 +98,7 @@ namespace ServiceStub
                     }
 
                     string target = requestLine[1];
-                    Uri url = new Uri(target.StartsWith("/") ? "http://" + (headers.ContainsKey("Host") ? headers["Host"] : "localhost") + target : target);
+                    Uri url = new Uri(target.StartsWith("/") ? scheme + (headers.ContainsKey("Host") ? headers["Host"] : "localhost") + target : target);
                     int status = 200;
                     string contentType = "text/plain", answer;
                     if (url.Host == "updates.software-vendor.example" && url.AbsolutePath == "/check.php")

@@ -196,6 +196,11 @@ Public Class ImportExportTests
             Assert.Contains("Online Category: Work", docs)
             Assert.Contains("Online Category: Work\Tools", Site("SUOnline", "ann", "Compiler"))
             Assert.NotNull(TestProfile.NodeByText(f.tvwMain.Nodes, "ann"))
+            ' The account's password reaches the service only over TLS.
+            stub.Kill()
+            Dim served As String = stub.StandardOutput.ReadToEnd()
+            Assert.Contains("POST https://suonline.example/sync.php", served)
+            Assert.DoesNotContain("http://suonline.example", served)
         Finally
             f.Close()
             StopStub(stub)
