@@ -73,8 +73,8 @@ namespace StorURL
         }
 
         /// <summary>
-        /// The URL: tree nodes hold a bookmark, or just its URL, in their Tag, and the floating tree
-        /// view opens Tag.ToString() in the browser.
+        /// The URL: the floating tree view's link nodes hold a bookmark in their Tag, and it opens
+        /// Tag.ToString() in the browser.
         /// </summary>
         public override string ToString()
         {

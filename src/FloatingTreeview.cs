@@ -400,7 +400,7 @@ namespace StorURL
                     bookmark.Password = AESEncryption.Encrypt(frm.BookmarkPassword, ApplicationPassword, Salt, "sha256", 2, "StorURLInitialVe", 256);
                 }
                 bookmark.Username = frm.BookmarkUsername;
-                SQLiteCommand query = new SQLiteCommand("insert into urls (parent, name, url, description, starred, favicon, tags, date_added) values (@parent, @name, @url, @description, @starred, @favicon, @tags, @date_added)", this.connection);
+                SQLiteCommand query = new SQLiteCommand("insert into urls (parent, name, url, description, starred, username, password, favicon, tags, date_added) values (@parent, @name, @url, @description, @starred, @username, @password, @favicon, @tags, @date_added)", this.connection);
                 query.Parameters.Add(new SQLiteParameter("@parent", category));
                 query.Parameters.Add(new SQLiteParameter("@name", bookmark.Name));
                 query.Parameters.Add(new SQLiteParameter("@url", bookmark.URL));
@@ -414,7 +414,7 @@ namespace StorURL
                 query.ExecuteNonQuery();
                 TreeNode node = new TreeNode();
                 node.Text = bookmark.Name;
-                node.Tag = bookmark.URL;
+                node.Tag = bookmark;
                 node.ToolTipText = bookmark.URL;
                 node.ContextMenuStrip = browserMenu;
                 if (bookmark.FavIcon != null)

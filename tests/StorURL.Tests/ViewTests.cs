@@ -208,6 +208,17 @@ namespace StorURL.Tests
                 TestDb.Select(f, "Starred");
                 tree.SelectedNode = tree.Nodes[0].Nodes[0];
                 Assert.Equal("Child", TestDb.Get<TreeView>(f, "tvMain").SelectedNode.Text);
+
+                // A link added here keeps its credentials, and one added with it selected goes beside it.
+                tree.SelectedNode = tree.Nodes[0];
+                TestDb.OnForm<AddBookmark>(d => { d.BookmarkName = "Mail"; d.BookmarkURL = "http://mail.example/"; d.BookmarkUsername = "me"; d.BookmarkPassword = "secret"; d.DialogResult = DialogResult.OK; });
+                TestDb.Call(ftv, "bAddBookmark_Click", null, EventArgs.Empty);
+                string stored = (string)TestDb.Sql(f, "select password from urls where name = 'Mail' and username = 'me'");
+                Assert.Equal("secret", AESEncryption.Decrypt(stored, TestDb.Get<string>(f, "ApplicationPassword"), TestDb.Get<string>(f, "Salt"), "sha256", 2, "StorURLInitialVe", 256));
+                tree.SelectedNode = tree.Nodes[0].LastNode;
+                TestDb.OnForm<AddBookmark>(d => { d.BookmarkName = "Beside"; d.BookmarkURL = "http://beside.example/"; d.DialogResult = DialogResult.OK; });
+                TestDb.Call(ftv, "bAddBookmark_Click", null, EventArgs.Empty);
+                Assert.Equal(1L, TestDb.Sql(f, "select parent from urls where name = 'Beside'"));
             }
         }
 
