@@ -139,6 +139,8 @@ namespace StorURL
                     nodes.Add(node);
                 }
             }
+            reader.Dispose();
+            query.Dispose();
             return nodes.ToArray();
         }
 
@@ -195,9 +197,10 @@ namespace StorURL
                             node.Expand();
                         }
                     }
-                    reader.Close();
-                    reader.Dispose();
                 }
+                reader.Close();
+                reader.Dispose();
+                query.Dispose();
             }
         }
 
@@ -417,7 +420,7 @@ namespace StorURL
                 node.Tag = bookmark;
                 node.ToolTipText = bookmark.URL;
                 node.ContextMenuStrip = browserMenu;
-                if (bookmark.FavIcon != null)
+                if (bookmark.FavIcon != null && Uri.IsWellFormedUriString(bookmark.URL, UriKind.Absolute))
                 {
                     string key = new Uri(bookmark.URL).Host;
                     if (!tvMain.ImageList.Images.ContainsKey(key)) tvMain.ImageList.Images.Add(key, bookmark.FavIcon);
@@ -461,7 +464,7 @@ namespace StorURL
             TreeNode tn = null;
             foreach (TreeNode treeNode in tvMain.Nodes)
             {
-                tn = FromText(tbFilter.Text, treeNode);
+                tn = FromText(tbFilter.Text, treeNode) ?? tn;
                 // Searching continues through the root folders while the match found is only a
                 // folder. If no link matches, the last non-null result is still selected.
                 if (tn != null && tn.ImageKey!="Folder")
