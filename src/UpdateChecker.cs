@@ -36,15 +36,15 @@ namespace StorURL
                 return;
             }
 
-            //parse json
-            JObject json = JObject.Parse(resp);
-            if (json["status"] != null && json["status"].ToString() == "invalid")
-            {
-                MessageBox.Show(new Form() { TopMost = true }, json["message"].ToString(), json["status"].ToString(), MessageBoxButtons.OK, MessageBoxIcon.Warning);
-                return;
-            }
             try
             {
+                //parse json
+                JObject json = JObject.Parse(resp);
+                if (json["status"] != null && json["status"].ToString() == "invalid")
+                {
+                    MessageBox.Show(new Form() { TopMost = true }, json["message"].ToString(), json["status"].ToString(), MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                    return;
+                }
                 string latest_version = "";
 
                 if (json["latest_version"] != null) { latest_version = json["latest_version"].ToString(); }

@@ -158,6 +158,25 @@ namespace StorURL.Tests
                 TestDb.Click(f, "checkForUpdatesToolStripMenuItem");
                 System.Net.WebRequest.DefaultWebProxy = null;
                 Assert.StartsWith("Unable to check for updates", seen);
+
+                // An answer that is no JSON, such as a proxy's login page, is reported too.
+                System.Net.HttpListener page = new System.Net.HttpListener();
+                int port = new Random().Next(20000, 40000);
+                page.Prefixes.Add("http://*:" + port + "/");
+                page.Start();
+                page.BeginGetContext(r =>
+                {
+                    byte[] html = System.Text.Encoding.ASCII.GetBytes("<html>Log in</html>");
+                    System.Net.HttpListenerResponse answer = page.EndGetContext(r).Response;
+                    answer.OutputStream.Write(html, 0, html.Length);
+                    answer.Close();
+                }, null);
+                TestDb.AnswerMessage(DialogResult.OK, s => seen = s);
+                System.Net.WebRequest.DefaultWebProxy = new System.Net.WebProxy("127.0.0.1", port);
+                TestDb.Click(f, "checkForUpdatesToolStripMenuItem");
+                System.Net.WebRequest.DefaultWebProxy = null;
+                page.Close();
+                Assert.Contains("don't know why", seen);
             }
         }
     }
