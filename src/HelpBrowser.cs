@@ -74,11 +74,12 @@ namespace StorURL
         if (pi == null || pi.IsDisposed) pi = new PopupImage();
         pi.PDiddy = this;
         pi.PB.ImageLocation = e.Url.AbsoluteUri;
+        pi.PB.Click -= new EventHandler(pbPopup_Click);
         pi.PB.Click += new EventHandler(pbPopup_Click);
         pi.ShowDialog(this);
       }
       // Web links open in the default browser rather than replacing the help page.
-      if (e.Url.AbsoluteUri.StartsWith("http"))
+      else if (e.Url.AbsoluteUri.StartsWith("http"))
       {
         e.Cancel = true;
         System.Diagnostics.Process.Start(e.Url.AbsoluteUri);
@@ -121,6 +122,7 @@ namespace StorURL
       // Its Value matches the anchor the Contents button jumps to.
       nvo.Name = nvo.Value = "Contents";
       // add the "Contents" object to the top of the list of documentation links
+      contentsList.Items.Clear();
       contentsList.Items.Add(nvo);
       foreach (HtmlElement link in hlinks)
       {
@@ -142,15 +144,18 @@ namespace StorURL
     private void img_Click(object sender, HtmlElementEventArgs e)
     {
       string imgsrc = (sender as HtmlElement).GetAttribute("src");
-      // Skips past the 7-character "base64," marker, so this only works for images embedded as
-      // base64 data URIs.
+      // Skips past the 7-character "base64," marker; images that are not embedded as base64 data
+      // URIs are left as they are.
+      if (imgsrc.IndexOf("base64,") < 0) return;
       string b64 = imgsrc.Substring(imgsrc.IndexOf("base64,") + 7);
       byte[] imgdata = Convert.FromBase64String(b64);
       if (pi == null || pi.IsDisposed) pi = new PopupImage();
       pi.PDiddy = this;
+      if (pi.PB.Image != null) pi.PB.Image.Dispose();
       pi.PB.Image = Image.FromStream(new MemoryStream(imgdata));
       // consider any image that is smaller than 100 pixels to be ignorable
       if (pi.PB.Image.Width < 100) return;
+      pi.PB.Click -= new EventHandler(pbPopup_Click);
       pi.PB.Click += new EventHandler(pbPopup_Click);
       pi.AdjustLocation();
       pi.ShowDialog(this);
