@@ -22,8 +22,9 @@ namespace StorURL
     {
         /// <summary>
         /// Runs on a BackgroundWorker thread, so the page fetch does not block the UI. It writes
-        /// through the form's shared connection. Only the insert happens here; any refresh of the
-        /// tree or toolbar has to be triggered elsewhere.
+        /// through a connection of its own, as the UI thread goes on using the form's connection.
+        /// Only the insert happens here; any refresh of the tree or toolbar has to be triggered
+        /// elsewhere.
         /// </summary>
         private void quickaddworker_DoWork(object sender, DoWorkEventArgs e)
         {
@@ -33,16 +34,20 @@ namespace StorURL
             // description and tags columns of the new row.
             DocumentDetails details = DocumentDetails.GetDetails(p.URL);
 
-            SQLiteCommand command = new SQLiteCommand("insert into urls (parent, url, name, description, tags, date_added) values (@parent, @url, @title, @description, @tags, @date_added)", this.connection);
-            command.Parameters.Add(new SQLiteParameter("@parent", p.Parent));
-            command.Parameters.Add(new SQLiteParameter("@url", p.URL));
-            command.Parameters.Add(new SQLiteParameter("@title", details.Title));
-            command.Parameters.Add(new SQLiteParameter("@description", details.Description));
-            command.Parameters.Add(new SQLiteParameter("@tags", details.Keywords));
-            // The time stored is local time, not UTC, the same as the other date_added writes in
-            // this class.
-            command.Parameters.Add(new SQLiteParameter("@date_added", DateTime.Now));
-            command.ExecuteNonQuery();
+            using (SQLiteConnection workerConnection = new SQLiteConnection(this.connection.ConnectionString))
+            {
+                workerConnection.Open();
+                SQLiteCommand command = new SQLiteCommand("insert into urls (parent, url, name, description, tags, date_added) values (@parent, @url, @title, @description, @tags, @date_added)", workerConnection);
+                command.Parameters.Add(new SQLiteParameter("@parent", p.Parent));
+                command.Parameters.Add(new SQLiteParameter("@url", p.URL));
+                command.Parameters.Add(new SQLiteParameter("@title", details.Title));
+                command.Parameters.Add(new SQLiteParameter("@description", details.Description));
+                command.Parameters.Add(new SQLiteParameter("@tags", details.Keywords));
+                // The time stored is local time, not UTC, the same as the other date_added writes in
+                // this class.
+                command.Parameters.Add(new SQLiteParameter("@date_added", DateTime.Now));
+                command.ExecuteNonQuery();
+            }
         }
 
         /// <summary>

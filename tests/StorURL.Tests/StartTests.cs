@@ -153,12 +153,17 @@ namespace StorURL.Tests
             int port = new Random().Next(20000, 40000);
             server.Prefixes.Add("http://127.0.0.1:" + port + "/");
             server.Start();
+            ManualResetEvent answer = new ManualResetEvent(true);
             new Thread(() =>
             {
-                HttpListenerContext c = server.GetContext();
-                byte[] page = Encoding.UTF8.GetBytes("<html><head><title>Dropped Page</title><meta name=\"description\" content=\"About it\"></head></html>");
-                c.Response.OutputStream.Write(page, 0, page.Length);
-                c.Response.Close();
+                for (int i = 0; i < 2; i++)
+                {
+                    HttpListenerContext c = server.GetContext();
+                    answer.WaitOne();
+                    byte[] page = Encoding.UTF8.GetBytes("<html><head><title>Dropped Page</title><meta name=\"description\" content=\"About it\"></head></html>");
+                    c.Response.OutputStream.Write(page, 0, page.Length);
+                    c.Response.Close();
+                }
             }) { IsBackground = true }.Start();
 
             using (StorURLForm f = TestDb.Open())
@@ -170,6 +175,21 @@ namespace StorURL.Tests
                 TreeNodeCollection nodes = TestDb.Get<TreeView>(f, "tvMain").Nodes;
                 Assert.Equal("Unsorted Bookmarks", nodes[nodes.Count - 4].Text);
                 Assert.True(TestDb.WaitFor(() => (long)TestDb.Sql(f, "select count(*) from urls u join categories c on u.parent = c.id where c.name = 'Unsorted Bookmarks' and u.name = 'Dropped Page' and u.description = 'About it'") == 1));
+
+                // The worker's row is its own, not part of what the window's connection does
+                // meanwhile: here a transaction, opened while the page loads, then rolled back.
+                answer.Reset();
+                TestDb.Call(toolbar, "bBookmarks_DragDrop", toolbar, new DragEventArgs(new DataObject("Text", "http://127.0.0.1:" + port + "/again"), 0, 0, 0, DragDropEffects.All, DragDropEffects.None));
+                SQLiteConnection connection = TestDb.Get<SQLiteConnection>(f, "connection");
+                SQLiteTransaction transaction = connection.BeginTransaction(System.Data.IsolationLevel.ReadCommitted);
+                answer.Set();
+                using (SQLiteConnection other = new SQLiteConnection(connection.ConnectionString))
+                {
+                    other.Open();
+                    Assert.True(TestDb.WaitFor(() => (long)new SQLiteCommand("select count(*) from urls where name = 'Dropped Page'", other).ExecuteScalar() == 2));
+                }
+                transaction.Rollback();
+                Assert.Equal(2L, TestDb.Sql(f, "select count(*) from urls where name = 'Dropped Page'"));
             }
             server.Close();
         }
