@@ -217,12 +217,12 @@ namespace StorURL
             if (File.Exists(SettingsFile))
             {
                 XmlSerializer serializer = new XmlSerializer(this.AppSettings.GetType());
-                StreamReader reader = new StreamReader(SettingsFile);
-                // Deserialization errors are not caught here. A malformed settings file makes the
-                // exception escape this method.
-                this.AppSettings = (StorURLSettings)serializer.Deserialize(reader);
-                reader.Close();
-                reader.Dispose();
+                using (StreamReader reader = new StreamReader(SettingsFile))
+                {
+                    // Deserialization errors are not caught here. A malformed settings file makes
+                    // the exception escape this method.
+                    this.AppSettings = (StorURLSettings)serializer.Deserialize(reader);
+                }
 
                 alwaysOnTopToolStripMenuItem.Checked = AppSettings.TopMost;
                 trayIcon.Visible = AppSettings.MinimizeToTray;
@@ -535,6 +535,7 @@ namespace StorURL
                 }
                 else
                 {
+                    reader.Close();
                     MessageBox.Show("This database does not have any root categories in it!", "Error loading categories", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 }
 
@@ -595,6 +596,8 @@ namespace StorURL
                     main.DropDown.Items.Add(child);
                 }
             }
+            reader.Close();
+            command.Dispose();
 
             floatingToolbar.BookmarkMenu = floatToolbarMenu;
             floatingToolbar.ButtonText = "StorURL";
@@ -634,6 +637,7 @@ namespace StorURL
                     RecursiveFloatingToolbar(sub);
                 }
             }
+            reader.Close();
 
             command = new SQLiteCommand("select * from urls where parent = @category order by name asc", this.connection);
             command.Parameters.Add(new SQLiteParameter("@category", menuitem.Tag));
@@ -678,6 +682,7 @@ namespace StorURL
                     tables.Add(reader["name"].ToString().ToLower());
                 }
             }
+            reader.Close();
 
             if (!tables.Contains("categories"))
             {
@@ -733,6 +738,7 @@ namespace StorURL
                     columns.Add(reader[1].ToString().ToLower());
                 }
             }
+            reader.Close();
 
             if (!columns.Contains("expanded"))
             {
@@ -768,6 +774,7 @@ namespace StorURL
                     columns.Add(reader[1].ToString().ToLower());
                 }
             }
+            reader.Close();
 
             if (!columns.Contains("scandate"))
             {
@@ -831,6 +838,7 @@ namespace StorURL
                     columns.Add(reader[1].ToString().ToLower());
                 }
             }
+            reader.Close();
 
             if (!columns.Contains("status"))
             {
