@@ -711,10 +711,9 @@ namespace StorURL
                     RegistryKey sk = rk_lm.OpenSubKey(skname);
                     if (sk != null)
                     {
-                        // A subkey whose default value is unset gives null here, and the ToString
-                        // call then throws. The catch below ends the whole pass for that hive, not
-                        // just that entry.
-                        browsername = sk.GetValue(null).ToString();
+                        // A subkey whose default value is unset gives an empty name here, and the
+                        // Capabilities name is tried.
+                        browsername = Convert.ToString(sk.GetValue(null));
                     }
                     if (browsername == string.Empty)
                     {
@@ -725,6 +724,7 @@ namespace StorURL
                         }
                     }
                     sk = rk_lm.OpenSubKey(skname + "\\shell\\open\\command");
+                    if (sk == null) continue;
                     // Quotes are stripped, but arguments after the executable stay in the string,
                     // so File.Exists fails and such entries are left out. The first hive to supply
                     // a name keeps it, so machine entries win over same-named user ones.
@@ -755,7 +755,7 @@ namespace StorURL
                     RegistryKey sk = rk_lm.OpenSubKey(skname);
                     if (sk != null)
                     {
-                        browsername = sk.GetValue(null).ToString();
+                        browsername = Convert.ToString(sk.GetValue(null));
                     }
                     if (browsername == string.Empty)
                     {
@@ -766,6 +766,7 @@ namespace StorURL
                         }
                     }
                     sk = rk_lm.OpenSubKey(skname + "\\shell\\open\\command");
+                    if (sk == null) continue;
                     string path = sk.GetValue(null).ToString();
                     path = path.Replace("\"", "");
                     if (File.Exists(path) && !browserlist.ContainsKey(browsername))
