@@ -103,7 +103,7 @@ namespace StorURL
                 this.pbScanStatus.Style = ProgressBarStyle.Marquee;
 
                 BackgroundWorker importChromeWorker = new BackgroundWorker();
-                importChromeWorker.DoWork += new DoWorkEventHandler(importChromeWorker_DoWork);
+                importChromeWorker.DoWork += OneImportAtATime(importChromeWorker_DoWork);
                 importChromeWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(importChromeWorker_RunWorkerCompleted);
                 // The import runs on a worker thread, so the settings below are saved while the
                 // import may still be running.
@@ -181,11 +181,16 @@ namespace StorURL
         }
 
         /// <summary>
-        /// Runs on the UI thread after DoWork; if DoWork threw, reading e.Result throws instead of
-        /// returning the node.
+        /// Runs on the UI thread after DoWork; if DoWork threw, the failure is reported as for the
+        /// other imports.
         /// </summary>
         void importChromeWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                importWorker_RunWorkerCompleted(sender, e);
+                return;
+            }
             TreeNode n = e.Result as TreeNode;
             // Inserts three places from the end, so the last three top-level tree nodes always
             // stay last; this needs at least three root nodes or the index goes negative.
@@ -269,7 +274,7 @@ namespace StorURL
                 this.pbScanStatus.Style = ProgressBarStyle.Marquee;
 
                 BackgroundWorker importEdgeWorker = new BackgroundWorker();
-                importEdgeWorker.DoWork += new DoWorkEventHandler(importEdgeWorker_DoWork);
+                importEdgeWorker.DoWork += OneImportAtATime(importEdgeWorker_DoWork);
                 importEdgeWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(importEdgeWorker_RunWorkerCompleted);
                 importEdgeWorker.RunWorkerAsync(ofd.FileName);
 
@@ -330,6 +335,11 @@ namespace StorURL
 
         void importEdgeWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                importWorker_RunWorkerCompleted(sender, e);
+                return;
+            }
             TreeNode n = e.Result as TreeNode;
             this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
 
@@ -412,7 +422,7 @@ namespace StorURL
                 this.pbScanStatus.Style = ProgressBarStyle.Marquee;
 
                 BackgroundWorker importIEWorker = new BackgroundWorker();
-                importIEWorker.DoWork += new DoWorkEventHandler(importIEWorker_DoWork);
+                importIEWorker.DoWork += OneImportAtATime(importIEWorker_DoWork);
                 importIEWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(importIEWorker_RunWorkerCompleted);
                 importIEWorker.RunWorkerAsync(iDir);
             }
@@ -550,7 +560,7 @@ namespace StorURL
                 this.pbScanStatus.Style = ProgressBarStyle.Marquee;
 
                 BackgroundWorker importFFJSONWorker = new BackgroundWorker();
-                importFFJSONWorker.DoWork += new DoWorkEventHandler(importFFJSONWorker_DoWork);
+                importFFJSONWorker.DoWork += OneImportAtATime(importFFJSONWorker_DoWork);
                 importFFJSONWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(importFFJSONWorker_RunWorkerCompleted);
                 importFFJSONWorker.RunWorkerAsync(ofd.FileName);
             }
@@ -591,6 +601,11 @@ namespace StorURL
 
         void importFFJSONWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                importWorker_RunWorkerCompleted(sender, e);
+                return;
+            }
             TreeNode n = e.Result as TreeNode;
             this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
 
@@ -689,7 +704,7 @@ namespace StorURL
                 // Only the file name goes to the worker, so the file is read again there and the
                 // document loaded here is used only for the check.
                 BackgroundWorker ImportSUXDBWorker = new BackgroundWorker();
-                ImportSUXDBWorker.DoWork += new DoWorkEventHandler(ImportSUXDBWorker_DoWork);
+                ImportSUXDBWorker.DoWork += OneImportAtATime(ImportSUXDBWorker_DoWork);
                 ImportSUXDBWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(ImportSUXDBWorker_RunWorkerCompleted);
                 ImportSUXDBWorker.RunWorkerAsync(ofd.FileName);
             }

@@ -60,9 +60,27 @@ namespace StorURL
             this.pbScanStatus.Style = ProgressBarStyle.Marquee;
 
             BackgroundWorker importWorker = new BackgroundWorker();
-            importWorker.DoWork += work;
+            importWorker.DoWork += OneImportAtATime(work);
             importWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(importWorker_RunWorkerCompleted);
             importWorker.RunWorkerAsync(argument);
+        }
+
+        /// <summary>
+        /// The import workers share the form's connection: they run one at a time, each inside one
+        /// transaction, so that a second import waits for the first and a worker that fails leaves
+        /// nothing behind.
+        /// </summary>
+        private DoWorkEventHandler OneImportAtATime(DoWorkEventHandler work)
+        {
+            return delegate (object sender, DoWorkEventArgs e)
+            {
+                lock (this.connection)
+                using (SQLiteTransaction transaction = this.connection.BeginTransaction())
+                {
+                    work(sender, e);
+                    transaction.Commit();
+                }
+            };
         }
 
         void importWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)

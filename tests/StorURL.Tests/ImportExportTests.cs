@@ -78,7 +78,8 @@ namespace StorURL.Tests
             using (StorURLForm f = TestDb.Open())
             {
                 string text = Temp("notes.html", "<html><body>not bookmarks</body></html>");
-                foreach (string item in new[] { "importFirefoxPlacesFileToolStripMenuItem", "netscapeBookmarksFileToolStripMenuItem", "importPrevStorURL1" })
+                TestDb.Get<StorURLSettings>(f, "AppSettings").ChromeImportPath = Path.GetDirectoryName(text);
+                foreach (string item in new[] { "importFirefoxPlacesFileToolStripMenuItem", "netscapeBookmarksFileToolStripMenuItem", "importPrevStorURL1", "importChromeBookmarkFileToolStripMenuItem", "firefoxJSONFileToolStripMenuItem" })
                 {
                     string seen = null;
                     TestDb.AnswerFileDialog(text);
@@ -89,6 +90,22 @@ namespace StorURL.Tests
                 }
                 Assert.Equal(1L, TestDb.Sql(f, "select count(*) from categories"));
                 Assert.Equal(3 + 1, TestDb.Get<TreeView>(f, "tvMain").Nodes.Count);
+
+                // An import started while another still reads its files waits for it, so its
+                // failure takes nothing of the other's with it.
+                string slow = Temp("ie/Slow.url");
+                Process.Start("mkfifo", slow).WaitForExit();
+                TestDb.OnForm<ImportIEWindow>(d => { d.FolderPath = Path.GetDirectoryName(slow); d.DialogResult = DialogResult.OK; });
+                TestDb.Click(f, "importIEFavoritesToolStripMenuItem");
+                string failed = null;
+                TestDb.AnswerFileDialog(text);
+                TestDb.AnswerMessage(DialogResult.OK, s => failed = s);
+                TestDb.Click(f, "importChromeBookmarkFileToolStripMenuItem");
+                TestDb.WaitFor(() => failed != null, 2);
+                Process.Start("cp", Temp("Slow.txt", "[InternetShortcut]\r\nURL=https://slow.example/\r\n") + " " + slow).WaitForExit();
+                Assert.True(TestDb.WaitFor(() => failed != null));
+                Assert.Equal(1L, TestDb.Sql(f, "select count(*) from urls u join categories c on u.parent = c.id where u.name = 'Slow' and c.name like 'Import: Internet Explorer%'"));
+                Assert.Equal(2L, TestDb.Sql(f, "select count(*) from categories"));
             }
         }
 
