@@ -36,13 +36,15 @@ namespace StorURL
                 return;
             }
 
+            // One hidden owner keeps the dialogs below on top; it is released when the check ends.
+            using (Form owner = new Form() { TopMost = true })
             try
             {
                 //parse json
                 JObject json = JObject.Parse(resp);
                 if (json["status"] != null && json["status"].ToString() == "invalid")
                 {
-                    MessageBox.Show(new Form() { TopMost = true }, json["message"].ToString(), json["status"].ToString(), MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                    MessageBox.Show(owner, json["message"].ToString(), json["status"].ToString(), MessageBoxButtons.OK, MessageBoxIcon.Warning);
                     return;
                 }
                 string latest_version = "";
@@ -65,7 +67,7 @@ namespace StorURL
 
                 if (local_first < remote_first || (local_first == remote_first && local_second < remote_second) || (local_first == remote_first && local_second == remote_second && local_third < remote_third) || (local_first == remote_first && local_second == remote_second && local_third == remote_third && local_fourth < remote_fourth))
                 {
-                    if (MessageBox.Show(new Form() { TopMost = true }, "A new version of StorURL is available." + Environment.NewLine + Environment.NewLine + Application.ProductVersion + " to " + latest_version + Environment.NewLine + Environment.NewLine + "Would you like to launch the updater now?", "New version available", MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes)
+                    if (MessageBox.Show(owner, "A new version of StorURL is available." + Environment.NewLine + Environment.NewLine + Application.ProductVersion + " to " + latest_version + Environment.NewLine + Environment.NewLine + "Would you like to launch the updater now?", "New version available", MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes)
                     {
                         string updater_path = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Updater.exe");
                         if (File.Exists(updater_path))
@@ -79,17 +81,17 @@ namespace StorURL
 
                             Application.Exit();
                         }
-                        else { MessageBox.Show(new Form() { TopMost = true }, "The updater is not available. Please visit our website to download the latest version manually.", "Updater not available", MessageBoxButtons.OK, MessageBoxIcon.Information); }
+                        else { MessageBox.Show(owner, "The updater is not available. Please visit our website to download the latest version manually.", "Updater not available", MessageBoxButtons.OK, MessageBoxIcon.Information); }
                     }
                 }
                 else
                 {
-                    if (!suppress_success) { MessageBox.Show(new Form() { TopMost = true }, "You are running the latest version of StorURL: " + Application.ProductVersion + ".", "Latest Version", MessageBoxButtons.OK, MessageBoxIcon.Information); }
+                    if (!suppress_success) { MessageBox.Show(owner, "You are running the latest version of StorURL: " + Application.ProductVersion + ".", "Latest Version", MessageBoxButtons.OK, MessageBoxIcon.Information); }
                 }
             }
             catch (Exception ex)
             {
-                MessageBox.Show(new Form() { TopMost = true }, "Unable to check for updates but I don't know why! :( The message is as follows:" + Environment.NewLine + ex.Message + Environment.NewLine + Environment.NewLine + "Please report this to LantaVia Software.", "Unable to check for updates", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                MessageBox.Show(owner, "Unable to check for updates but I don't know why! :( The message is as follows:" + Environment.NewLine + ex.Message + Environment.NewLine + Environment.NewLine + "Please report this to LantaVia Software.", "Unable to check for updates", MessageBoxButtons.OK, MessageBoxIcon.Information);
             }
         }
     }
