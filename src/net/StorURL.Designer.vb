@@ -1,11 +1,6 @@
 Imports System.Windows.Forms
 #Region "Imports"
 Imports System
-Imports StorURL.net.StorURL.dataCompare
-Imports StorURL.net.StorURL.TVWSorting
-Imports StorURL.net.TakeMyBrowser
-Imports StorURL.net.StorURLLink
-Imports StorURL.net.StorURL.dataFindReplace
 #End Region
 #Region "Form Design"
 Namespace StorURL.net

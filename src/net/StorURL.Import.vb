@@ -1,7 +1,6 @@
 Option Explicit On
 
 Imports System.IO
-Imports StorURL.Encryption
 Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 
