@@ -158,7 +158,7 @@ Public Class Options
         Me.gbSyncOnline.Enabled = chkSyncOnline.Checked
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExternalEditor.Click
+    Private Sub cmdExternalEditor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExternalEditor.Click
         If MessageBox.Show("Now launching the system default editor for cascading style sheet files. Please save and close the editor before returning to StorURL." & lf & lf & "Are you sure you would like to continue?", "External Editor", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
 
         ' Each launch overwrites html.css in the user's profile folder with the current text box

@@ -571,7 +571,7 @@ Partial Public Class StorURL
 #End Region
 
 #Region "Event Handlers"
-    Private Sub mnuEnglish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnglish.Click, mnuFrench.Click, mnuGerman.Click, mnuSpanish.Click
+    Private Sub LanguageClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEnglish.Click, mnuFrench.Click, mnuGerman.Click, mnuSpanish.Click
         Dim cmnu As MenuItem = DirectCast(sender, MenuItem)
         Language = cmnu.Text
         Select Case cmnu.Text
