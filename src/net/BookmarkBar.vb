@@ -1,6 +1,6 @@
 Namespace StorURL.net
 Public Class BookmarkBar
-    Dim xx, yy As Integer
+    Dim grabX, grabY As Integer
     Dim tt As ToolTip
 
     Private Sub BookmarkBar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -20,8 +20,8 @@ Public Class BookmarkBar
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Store the grab point in button coordinates, because MouseMove moves the form by the
             ' cursor's offset from it.
-            xx = e.X
-            yy = e.Y
+            grabX = e.X
+            grabY = e.Y
             cmdBtn.Cursor = Cursors.SizeAll
         Else
             ' Any other button opens the menu just below the bar.
@@ -35,8 +35,8 @@ Public Class BookmarkBar
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Example: grabbed at X=10, cursor now at X=14, so Left grows by 4 and the grab point
             ' stays under the cursor.
-            Me.Left -= (xx - e.X)
-            Me.Top -= (yy - e.Y)
+            Me.Left -= (grabX - e.X)
+            Me.Top -= (grabY - e.Y)
         End If
     End Sub
 

@@ -28,32 +28,32 @@ Partial Public Class StorURL
         If parentFolder = startFolder Then
             Return
         End If
-        Dim res As String = ""
-        Dim res2 As String = ""
+        Dim url As String = ""
+        Dim description As String = ""
         Dim counter As Integer = 0
         For Each thesite As String In Directory.GetFiles(parentFolder)
             ' Progress is always 0 percent; only the file name is reported.
             exportbgw.ReportProgress(0, thesite.Substring(thesite.LastIndexOfAny("\/".ToCharArray) + 1))
             Dim sr As New StreamReader(thesite)
-            Dim str1 As String
+            Dim line As String
             While sr.Peek <> -1
-                str1 = sr.ReadLine
+                line = sr.ReadLine
                 ' Only lines starting with ":" count. The first is skipped, the second is the URL,
                 ' and the third plus the rest of the file is the description.
-                If Not str1 = "" And str1.StartsWith(":") Then
+                If Not line = "" And line.StartsWith(":") Then
                     Select Case counter
                         Case 0
-                            str1 = Mid(str1, 2)
+                            line = Mid(line, 2)
                         Case 1
-                            str1 = Mid(str1, 2)
-                            res = str1
+                            line = Mid(line, 2)
+                            url = line
                         Case 2
-                            str1 = Mid(str1, 2)
-                            res2 = str1
-                            res2 = res2 & sr.ReadToEnd
+                            line = Mid(line, 2)
+                            description = line
+                            description = description & sr.ReadToEnd
                             ' Newlines become "¬" so a multi-line description fits in one INI
                             ' value.
-                            res2 = res2.Replace(Environment.NewLine, "¬")
+                            description = description.Replace(Environment.NewLine, "¬")
                             Exit While
                     End Select
                     counter = counter + 1
@@ -63,12 +63,12 @@ Partial Public Class StorURL
             sr.Dispose()
             ' For example, site "News" in startFolder\Work becomes Favorites\Work\News.url.
             Dim fullfilename As String = FavFolder & parentFolder.Replace(startFolder, "") & thesite.Substring(thesite.LastIndexOfAny("\/".ToCharArray)) & ".url"
-            PublicStuff.WriteINI("InternetShortcut", "URL", res, fullfilename)
-            PublicStuff.WriteINI("InternetShortcut", "Description", res2, fullfilename)
+            PublicStuff.WriteINI("InternetShortcut", "URL", url, fullfilename)
+            PublicStuff.WriteINI("InternetShortcut", "Description", description, fullfilename)
             ' The field counter and the fields restart for each site file.
             counter = 0
-            res = ""
-            res2 = ""
+            url = ""
+            description = ""
         Next
     End Sub
     ''' <summary>
@@ -194,11 +194,11 @@ Partial Public Class StorURL
                 ' Only the first selected site is moved.
                 Dim lvi As ListViewItem = lstMain.SelectedItems(0)
                 Dim newcat As String = Me.defaultnode.Tag.ToString
-                Dim afn As String = lvi.Tag.ToString
-                afn = afn.Substring(afn.LastIndexOfAny("\/".ToCharArray) + 1)
+                Dim fileName As String = lvi.Tag.ToString
+                fileName = fileName.Substring(fileName.LastIndexOfAny("\/".ToCharArray) + 1)
                 ' File.Move throws if a file with that name already exists in the default
                 ' category.
-                File.Move(lvi.Tag.ToString, newcat & "\" & afn)
+                File.Move(lvi.Tag.ToString, newcat & "\" & fileName)
                 ' Keeps the selection at the same index, clamped to the last item: removing index
                 ' 4 of 5 items selects index 3. An emptied list selects nothing.
                 Dim ii As Integer = lvi.Index

@@ -19,7 +19,7 @@ Partial Public Class StorURL
             Directory.CreateDirectory(deststring)
             tvwMain.Nodes.Add("IE Favorites").Tag = deststring
         End If
-        Dim cursor As String
+        Dim favTitle As String
         Dim tempstring As String
 
         For Each curfile In Directory.GetFiles(userpath)
@@ -28,10 +28,10 @@ Partial Public Class StorURL
             If curfile.EndsWith(".url", StringComparison.OrdinalIgnoreCase) Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
                 tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
-                cursor = tempstring
+                favTitle = tempstring
                 tempstring = tempstring.Replace(".", "_")
                 Dim srFav As New StreamWriter(deststring & "\" & tempstring)
-                srFav.WriteLine(":" & cursor)
+                srFav.WriteLine(":" & favTitle)
                 srFav.WriteLine(":" & ReadINI("InternetShortcut", "URL", curfile))
                 srFav.WriteLine()
                 srFav.WriteLine(":" & ReadINI("InternetShortcut", "Description", curfile))
@@ -187,7 +187,7 @@ Partial Public Class StorURL
             Directory.CreateDirectory(deststring)
             tvwMain.Nodes.Add("IE Favorites").Tag = deststring
         End If
-        Dim cursor As String
+        Dim favTitle As String
         Dim tempstring As String
 
         For Each curfile In Directory.GetFiles(userpath)
@@ -195,10 +195,10 @@ Partial Public Class StorURL
             If curfile.EndsWith(".url", StringComparison.OrdinalIgnoreCase) Then
                 tempstring = Mid(curfile, 1, curfile.LastIndexOf("."))
                 tempstring = Mid(tempstring, tempstring.LastIndexOfAny("\/".ToCharArray) + 2)
-                cursor = tempstring
+                favTitle = tempstring
                 tempstring = tempstring.Replace(".", "_")
                 Dim srFav As New StreamWriter(deststring & "\" & tempstring)
-                srFav.WriteLine(":" & cursor)
+                srFav.WriteLine(":" & favTitle)
                 srFav.WriteLine(":" & ReadINI("InternetShortcut", "URL", curfile))
                 srFav.WriteLine()
                 srFav.WriteLine(":" & ReadINI("InternetShortcut", "Description", curfile))
@@ -265,44 +265,44 @@ Partial Public Class StorURL
         Dim srInit As New StreamReader(userpath)
 
         Dim currCategory As String = ""
-        Dim curname As String
+        Dim curline As String
 
         Try
         While srInit.Peek <> -1
             'Read the next line
-            curname = srInit.ReadLine()
+            curline = srInit.ReadLine()
             'Trim the fat (whitespace) from the line
-            curname = curname.Trim()
+            curline = curline.Trim()
 
             'get rid of empty <dt>
-            curname = curname.Replace("<DT>", "")
-            curname = curname.Replace("<dt>", "")
+            curline = curline.Replace("<DT>", "")
+            curline = curline.Replace("<dt>", "")
 
-            If curname.StartsWith("<H3") Or curname.StartsWith("<h3") Then
+            If curline.StartsWith("<H3") Or curline.StartsWith("<h3") Then
                 'this is a category
-                Dim tempstart As Integer = curname.IndexOf(">") + 1
-                Dim tempend As Integer = curname.IndexOf("<", tempstart)
-                currCategory = curname.Substring(tempstart, tempend - tempstart)
+                Dim tempstart As Integer = curline.IndexOf(">") + 1
+                Dim tempend As Integer = curline.IndexOf("<", tempstart)
+                currCategory = curline.Substring(tempstart, tempend - tempstart)
             End If
 
-            If curname.StartsWith("</DL>") Or curname.StartsWith("</dl>") Then
+            If curline.StartsWith("</DL>") Or curline.StartsWith("</dl>") Then
                 'end of category
                 currCategory = "Bookmarks"
             End If
 
-            If Not curname.ToLower.IndexOf("<a href=") = -1 Then
+            If Not curline.ToLower.IndexOf("<a href=") = -1 Then
                 Dim favURL As String
                 Dim favName As String
 
-                Dim urlpos1 As Integer = curname.ToLower.IndexOf("<a href=") + 9
-                Dim urlpos2 As Integer = curname.IndexOf(Chr(34), urlpos1)
+                Dim urlpos1 As Integer = curline.ToLower.IndexOf("<a href=") + 9
+                Dim urlpos2 As Integer = curline.IndexOf(Chr(34), urlpos1)
 
-                favURL = curname.Substring(urlpos1, urlpos2 - urlpos1)
+                favURL = curline.Substring(urlpos1, urlpos2 - urlpos1)
 
-                Dim namepos1 As Integer = curname.IndexOf(">", urlpos2) + 1
-                Dim namepos2 As Integer = curname.IndexOf("<", namepos1)
+                Dim namepos1 As Integer = curline.IndexOf(">", urlpos2) + 1
+                Dim namepos2 As Integer = curline.IndexOf("<", namepos1)
 
-                favName = curname.Substring(namepos1, namepos2 - namepos1)
+                favName = curline.Substring(namepos1, namepos2 - namepos1)
 
                 Dim favFileName As String = SafeFileName(favName)
 
@@ -523,13 +523,13 @@ Partial Public Class StorURL
         mnuFind.Text = "Find..."
         mnuScan.Text = "Scan Link"
         mnuScanSelected.Text = "Selected Link"
-        Dim sasstr As String = "-"
+        Dim selectedCategory As String = "-"
         If tvwMain.SelectedNode Is Nothing Then
-            sasstr = "-"
+            selectedCategory = "-"
         Else
-            sasstr = tvwMain.SelectedNode.Text
+            selectedCategory = tvwMain.SelectedNode.Text
         End If
-        mnuScanAll.Text = "All links in " & sasstr
+        mnuScanAll.Text = "All links in " & selectedCategory
         mnuLogViewer.Text = "Scan Log Viewer"
         mnuOptions.Text = "Options"
 
