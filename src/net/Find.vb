@@ -361,12 +361,10 @@ Public Class Find
         If lstResults.SelectedItems.Count = 0 Then Exit Sub
 
         Dim psInfo As New ProcessStartInfo
-        Dim URI As String
 
         'set the URI to the current one....I guess for FF this isn't necessary, but
         'sometimes it is ...cough IE Cough
-        URI = lstResults.SelectedItems.Item(0).SubItems.Item(2).Text
-        psInfo.Arguments = URI
+        psInfo.Arguments = lstResults.SelectedItems.Item(0).SubItems.Item(2).Text
 
         'now load that sucker bro
         Select Case WhatBrowser

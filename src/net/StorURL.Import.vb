@@ -59,8 +59,8 @@ Partial Public Class StorURL
 
     Private Sub ImportWorkerReportProgress(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
         If wait IsNot Nothing Then
-            tmpstring = e.UserState.ToString
-            wait.Label2.Text = tmpstring.Substring(tmpstring.LastIndexOfAny("\/".ToCharArray) + 1)
+            Dim reportedFile As String = e.UserState.ToString
+            wait.Label2.Text = reportedFile.Substring(reportedFile.LastIndexOfAny("\/".ToCharArray) + 1)
             wait.Invalidate()
         End If
     End Sub

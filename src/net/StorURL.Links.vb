@@ -226,11 +226,7 @@ Partial Public Class StorURL
 
     Private Sub OpenURL(ByVal WhatBrowser As BrowserTypes)
         Dim startInfo As New ProcessStartInfo
-        Dim WhatToOpen As String
-
-        WhatToOpen = lblInfoURL.Text
-
-        startInfo.Arguments = WhatToOpen
+        startInfo.Arguments = lblInfoURL.Text
 
         Select Case WhatBrowser
             Case BrowserTypes.DefaultBrowser

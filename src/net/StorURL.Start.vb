@@ -27,7 +27,6 @@ Partial Public Class StorURL
     Private previewSize As Integer = 200
     Private importbgw As System.ComponentModel.BackgroundWorker
     Private wait As PleaseWait
-    Private tmpstring As String
     Private controlKeyDown, shiftKeyDown As Boolean
     Friend abortScan As Boolean
     Friend floatingtoolbar As New BookmarkBar
