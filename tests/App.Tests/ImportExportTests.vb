@@ -73,7 +73,7 @@ Public Class ImportExportTests
     <Fact>
     Public Sub ImportWizardBringsInFavoritesFirefoxAndOperaBookmarks()
         TestProfile.Reset()
-        Dim appData As String = Path.Combine(Path.GetTempPath(), "vb45-appdata")
+        Dim appData As String = Path.Combine(Path.GetTempPath(), "vb-appdata")
         If Directory.Exists(appData) Then Directory.Delete(appData, True)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", appData)
         Dim ff As String = Path.Combine(appData, "Mozilla", "Firefox", "Profiles", "x.default")
@@ -82,7 +82,7 @@ Public Class ImportExportTests
         Dim opera As String = Path.Combine(appData, "Opera", "Opera", "profile")
         Directory.CreateDirectory(opera)
         File.WriteAllText(Path.Combine(opera, "opera6.adr"), Lines("Opera Hotlist version 2.0", "#URL", vbTab & "ID=1", vbTab & "NAME=Three", vbTab & "URL=http://three.example/", "", "#URL", vbTab & "NAME=Four", vbTab & "URL=http://four.example/"))
-        Dim fav As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Favorites", "VB45 Import")
+        Dim fav As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Favorites", "VB Import")
         Directory.CreateDirectory(Path.Combine(fav, "Sub"))
         File.WriteAllText(Path.Combine(fav, "Five.url"), Lines("[InternetShortcut]", "URL=http://five.example/"))
         File.WriteAllText(Path.Combine(fav, "Sub", "Six.url"), Lines("[InternetShortcut]", "URL=http://six.example/"))
@@ -99,10 +99,10 @@ Public Class ImportExportTests
                                                               End Sub)
             Wizard(f, Function(d) d.optFirefox)
             Wizard(f, Function(d) d.optOpera)
-            For Each category In {"IE Favorites", "VB45 Import", "Sub", "Firefox Imports", "Opera Imports"}
+            For Each category In {"IE Favorites", "VB Import", "Sub", "Firefox Imports", "Opera Imports"}
                 Assert.NotNull(TestProfile.NodeByText(f.tvwMain.Nodes, category))
             Next
-            Assert.Equal({":Six", ":http://six.example/"}, Site("IE Favorites", "VB45 Import", "Sub", "Six").Take(2))
+            Assert.Equal({":Six", ":http://six.example/"}, Site("IE Favorites", "VB Import", "Sub", "Six").Take(2))
             Assert.Equal({":Two", ":http://two.example/"}, Site("Firefox Imports", "Two").Take(2))
             Assert.Contains("Previous Category: Tools", Site("Firefox Imports", "One"))
             Assert.Equal({":Four", ":http://four.example/"}, Site("Opera Imports", "Four").Take(2))
@@ -141,7 +141,7 @@ Public Class ImportExportTests
     <Fact>
     Public Sub ImportWizardReadsBothOldStorURLDatabases()
         TestProfile.Reset()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "vb45-udb")
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "vb-udb")
         Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(dir, "links.udb"), Lines("Alpha|http://alpha.example/|First", "Beta|http://beta.example/|Second", "Epsilon|http://epsilon.example/"))
         File.WriteAllText(Path.Combine(dir, "sitedb.udb"), Lines("# StorURL 2", "+Work", "-Work\Tools|Work", "=Gamma|http://gamma.example/|Third|0|Work", "=Delta|http://delta.example/|Fourth|0|Work\Tools"))
@@ -163,7 +163,7 @@ Public Class ImportExportTests
         TestProfile.Reset()
         TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/", "Manuels à jour")
         TestProfile.AddSiteFile("Work\Tools", "Compiler", "http://cc.example/")
-        Dim data As String = Path.Combine(Path.GetTempPath(), "vb45-stub")
+        Dim data As String = Path.Combine(Path.GetTempPath(), "vb-stub")
         If Directory.Exists(data) Then Directory.Delete(data, True)
         Directory.CreateDirectory(data)
         File.WriteAllText(Path.Combine(data, "accounts.txt"), Lines("ann" & vbTab & "pw"))
@@ -211,7 +211,7 @@ Public Class ImportExportTests
     Public Sub BackupThenRestoreReplacesTheProfile()
         TestProfile.Reset()
         TestProfile.AddSiteFile("Work", "Docs", "http://docs.example/")
-        Dim zip As String = Path.Combine(Path.GetTempPath(), "vb45-backup.zip")
+        Dim zip As String = Path.Combine(Path.GetTempPath(), "vb-backup.zip")
         If File.Exists(zip) Then File.Delete(zip)
         Dim f = TestProfile.OpenForm()
         AnswerFileDialog(zip)
@@ -264,7 +264,7 @@ Public Class ImportExportTests
         Dim f = TestProfile.OpenForm()
         PublicStuff.StyleSheet = "<style type='text/css'>.rowB { color: red; }</style>"
         f.tvwMain.SelectedNode = TestProfile.NodeByText(f.tvwMain.Nodes, "Work")
-        Dim page As String = Path.Combine(Path.GetTempPath(), "vb45-page.html")
+        Dim page As String = Path.Combine(Path.GetTempPath(), "vb-page.html")
         For Each item In {f.tvwPopUpGenHTML, f.mnuGenHTMLAll}
             If File.Exists(page) Then File.Delete(page)
             AnswerFileDialog(page)

@@ -169,7 +169,7 @@ Public Class ToolsTests
     <Fact>
     Public Sub CheckForUpdatesShowsWhatTheServiceAnswers()
         TestProfile.Reset()
-        Dim data As String = Path.Combine(Path.GetTempPath(), "vb45-updates")
+        Dim data As String = Path.Combine(Path.GetTempPath(), "vb-updates")
         Directory.CreateDirectory(data)
         File.WriteAllText(Path.Combine(data, "versions.txt"), "1 = 99.1.0.0" & vbLf)
         Dim stub = StartStub(data)
