@@ -194,7 +194,7 @@ namespace StorURL
             TreeNode n = e.Result as TreeNode;
             // Inserts three places from the end, so the last three top-level tree nodes always
             // stay last; this needs at least three root nodes or the index goes negative.
-            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
+            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - Special_Category_Count, n);
 
             this.tvMain.SelectedNode = n;
             this.lStatusText.Text = "Chrome bookmark import completed!";
@@ -341,7 +341,7 @@ namespace StorURL
                 return;
             }
             TreeNode n = e.Result as TreeNode;
-            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
+            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - Special_Category_Count, n);
 
             this.tvMain.SelectedNode = n;
             this.lStatusText.Text = "Edge bookmark import completed!";
@@ -470,7 +470,7 @@ namespace StorURL
         void importIEWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
             TreeNode n = e.Result as TreeNode;
-            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
+            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - Special_Category_Count, n);
             
             this.tvMain.SelectedNode = n;
             this.lStatusText.Text = "Internet Explorer import completed!";
@@ -607,7 +607,7 @@ namespace StorURL
                 return;
             }
             TreeNode n = e.Result as TreeNode;
-            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - 3, n);
+            this.tvMain.Nodes.Insert(this.tvMain.Nodes.Count - Special_Category_Count, n);
 
             this.tvMain.SelectedNode = n;
             this.lStatusText.Text = "Firefox JSON file import completed!";
