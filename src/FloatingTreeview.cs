@@ -184,13 +184,13 @@ namespace StorURL
                 // everything below them.
                 if (reader.HasRows)
                 {
-                    string w = "";
+                    string name = "";
                     while (reader.Read())
                     {
                         int id = -1;
                         int.TryParse(reader["id"].ToString(), out id);
-                        w = reader["name"].ToString();
-                        TreeNode node = GetCategories(id, w);
+                        name = reader["name"].ToString();
+                        TreeNode node = GetCategories(id, name);
                         tvMain.Nodes.Add(node);
                         if (reader["expanded"].ToString() == "1")
                         {
@@ -238,11 +238,11 @@ namespace StorURL
             // The default separator is one space. For example, the arguments "-new" and the URL
             // give "-new" plus a space plus the URL, or no space at all when
             // UseSpaceBetweenPathAndURL is false.
-            string arguments = " ";
+            string space = " ";
 
             ToolStripBrowserMenuItem mnuItem = sender as ToolStripBrowserMenuItem;
 
-            if (!mnuItem.UseSpaceBetweenPathAndURL) arguments = "";
+            if (!mnuItem.UseSpaceBetweenPathAndURL) space = "";
 
             ProcessStartInfo psTemp = new ProcessStartInfo();
 
@@ -250,7 +250,7 @@ namespace StorURL
 
             // The menu item's Tag holds the browser executable path.
             psTemp.FileName = mnuItem.Tag.ToString();
-            psTemp.Arguments = mnuItem.Arguments + arguments + bookmark.URL;
+            psTemp.Arguments = mnuItem.Arguments + space + bookmark.URL;
             System.Diagnostics.Process.Start(psTemp);
         }
 
