@@ -197,9 +197,9 @@ namespace StorURL
         /// 1500999 becomes 1500 ms. The result keeps the Kind of epoch_start, with no conversion to
         /// local time.
         /// </summary>
-        public static DateTime TimestampConvert(DateTime epoch_start, long microsex)
+        public static DateTime TimestampConvert(DateTime epoch_start, long microseconds)
         {
-            return epoch_start.AddMilliseconds(microsex / 1000);
+            return epoch_start.AddMilliseconds(microseconds / 1000);
         }
 
         /// <summary>
