@@ -2,6 +2,6 @@ namespace StorURL
 {
     public static class Constants
     {
-        public const int CRAZY_MAX = 10;
+        public const int MAX_RECENT_DATABASES = 10;
     }
 }

@@ -20,9 +20,9 @@ namespace StorURL
         {
             RecentList.Remove(filename);
             RecentList.Insert(0, filename);
-            if (RecentList.Count > Constants.CRAZY_MAX)
+            if (RecentList.Count > Constants.MAX_RECENT_DATABASES)
             {
-                RecentList.RemoveRange(Constants.CRAZY_MAX, RecentList.Count - Constants.CRAZY_MAX);
+                RecentList.RemoveRange(Constants.MAX_RECENT_DATABASES, RecentList.Count - Constants.MAX_RECENT_DATABASES);
             }
         }
 
