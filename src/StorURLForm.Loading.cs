@@ -452,11 +452,7 @@ namespace StorURL
             tvMain.Nodes.Clear();
             LoadFloatingToolbar();
 
-            ToolStripMenuItem importmenu = importToolStripMenuItem;
-            ToolStripMenuItem exportmenu = exportToolStripMenuItem;
-            ToolStripMenuItem backupmenu = backupDatabaseToolStripMenuItem;
-            ToolStripMenuItem htmlmenu = generateHTMLToolStripMenuItem;
-            scanEntireDatabaseToolStripMenuItem.Enabled = setDatabasePasswordToolStripMenuItem.Enabled = htmlmenu.Enabled = backupmenu.Enabled = exportmenu.Enabled = importmenu.Enabled = true;
+            scanEntireDatabaseToolStripMenuItem.Enabled = setDatabasePasswordToolStripMenuItem.Enabled = generateHTMLToolStripMenuItem.Enabled = backupDatabaseToolStripMenuItem.Enabled = exportToolStripMenuItem.Enabled = importToolStripMenuItem.Enabled = true;
 
             using (SQLiteTransaction transaction = connection.BeginTransaction())
             {
