@@ -144,8 +144,7 @@ namespace StorURL
                 {
                     ProcessStartInfo psi = new ProcessStartInfo();
                     psi.FileName = settings.OverrideBrowser.Path;
-                    string s = string.Format("{0} {1}", settings.OverrideBrowser.Arguments, bm.URL);
-                    psi.Arguments = s;
+                    psi.Arguments = string.Format("{0} {1}", settings.OverrideBrowser.Arguments, bm.URL);
                     Process.Start(psi);
                 }
                 else
