@@ -336,7 +336,7 @@ namespace StorURL
             FloatingToolbarFontName = "Segoe UI";
             FloatingToolbarFontSize = 8.0f;
             // Int form of FontStyle; 1 is Bold.
-            FloatingToolbarFontStyle = 1; //bold
+            FloatingToolbarFontStyle = (int)FontStyle.Bold;
             FloatingToolbarWidth = 75;
             FloatingToolbarHeight = 22;
 
