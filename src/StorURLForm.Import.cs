@@ -432,7 +432,6 @@ namespace StorURL
         {
             int newCategory = 0;
             string catName = "Import: Internet Explorer " + DateTime.Now.ToShortDateString();
-            int newcategory = 0;
 
             // Unlike the other importers, a same-day Internet Explorer import reuses the existing
             // dated category with the same name.
@@ -445,7 +444,7 @@ namespace StorURL
                 dbcmd.Parameters.Add(new SQLiteParameter("@catname", catName));
                 dbcmd.ExecuteNonQuery();
                 
-                newcategory = Convert.ToInt32(this.connection.LastInsertRowId);
+                newCategory = Convert.ToInt32(this.connection.LastInsertRowId);
             }
             else
             {
@@ -453,12 +452,12 @@ namespace StorURL
                 dbcmd2.Parameters.Add(new SQLiteParameter("@catname", catName));
                 // If several categories share the name, ExecuteScalar returns only the id from the
                 // first row.
-                newcategory = Convert.ToInt32(dbcmd2.ExecuteScalar());
+                newCategory = Convert.ToInt32(dbcmd2.ExecuteScalar());
             }
 
             TreeNode ienode = new TreeNode();
             ienode.Text = catName;
-            ienode.Tag = newcategory;
+            ienode.Tag = newCategory;
             ienode.ContextMenuStrip = this.tvMainRCMenu;
 
             // The path passed in comes from the dialog and has already been checked to exist.
