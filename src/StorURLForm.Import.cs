@@ -517,10 +517,10 @@ namespace StorURL
                     // either one stops the scan.
                     while (sr.Peek() > 0)
                     {
-                        string URL = sr.ReadLine();
-                        if (URL.StartsWith("URL="))
+                        string line = sr.ReadLine();
+                        if (line.StartsWith("URL="))
                         {
-                            NewUrl.URL = URL.Substring(URL.IndexOf("=")+1);
+                            NewUrl.URL = line.Substring(line.IndexOf("=")+1);
                             break; //while
                         }
                     }
