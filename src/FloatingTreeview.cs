@@ -507,19 +507,19 @@ namespace StorURL
         {
             if (MyDaddy != null)
             {
-                string s = string.Empty;
+                string id = string.Empty;
                 // Folders are recognised by their ImageKey. Link nodes always have a parent
                 // folder, so Parent.Tag is a category id.
                 if (tvMain.SelectedNode.ImageKey == "Folder")
                 {
-                    s = tvMain.SelectedNode.Tag.ToString();
+                    id = tvMain.SelectedNode.Tag.ToString();
                 }
                 else
                 {
-                    s = tvMain.SelectedNode.Parent.Tag.ToString();
+                    id = tvMain.SelectedNode.Parent.Tag.ToString();
                 }
 
-                MyDaddy.SelectNode(s);
+                MyDaddy.SelectNode(id);
             }
         }
 
